@@ -83,13 +83,13 @@ Public Class frm_Finals
             If IO.File.Exists(sAppPath & "\Flags\" & Reader.Item("fldTeam1ID") & ".jpg") Then
                 limgFlags.Images.Add(New Bitmap(sAppPath & "\Flags\" & Reader.Item("fldTeam1ID").ToString & ".jpg"))
             Else
-                limgFlags.Images.Add(New Bitmap(sAppPath & "\Flags\NONE.jpg"))
+                limgFlags.Images.Add(New Bitmap((sAppPath & "\Flags\NONE.jpg").Replace("\", IO.Path.DirectorySeparatorChar)))
             End If
             alKeys.Add(Reader.Item("fldTeam1ID"))
             If IO.File.Exists(sAppPath & "\Flags\" & Reader.Item("fldTeam2ID") & ".jpg") Then
                 limgFlags.Images.Add(New Bitmap(sAppPath & "\Flags\" & Reader.Item("fldTeam2ID").ToString & ".jpg"))
             Else
-                limgFlags.Images.Add(New Bitmap(sAppPath & "\Flags\NONE.jpg"))
+                limgFlags.Images.Add(New Bitmap((sAppPath & "\Flags\NONE.jpg").Replace("\", IO.Path.DirectorySeparatorChar)))
             End If
             alKeys.Add(Reader.Item("fldTeam2ID"))
 

@@ -156,7 +156,7 @@ Public Class frm_Update
             Dim larrfi_Data As IO.FileInfo() = ldir_Data.GetFiles("*.Cres")
             Dim mUpperData As Integer = larrfi_Data.GetUpperBound(0)
             For mUpperData = 0 To mUpperData
-                CType(detView.Items("cbxFiles"), Resco.Controls.ItemComboBox).Add(larrfi_Data.GetValue(mUpperData))
+                CType(detView.Items("cbxFiles"), Resco.Controls.ItemComboBox).Add(larrfi_Data(mUpperData).Name)
             Next
 
             If CType(detView.Items("cbxFiles"), Resco.Controls.ItemComboBox).Items.GetUpperBound(0) = -1 Then

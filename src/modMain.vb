@@ -95,7 +95,7 @@ Module modMain
     End Function
 
     Private Function AppPath() As String
-        Return Path.GetDirectoryName(Assembly.GetExecutingAssembly.GetName.CodeBase.ToString)
+        Return Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
     End Function
 
     Public Function FakeTransparency(ByRef bmp As Bitmap, ByVal bgcolor As Color) As Bitmap
@@ -264,7 +264,7 @@ Module modMain
             Return New Bitmap(sAppPath & "\Flags\" & TeamID & ".jpg")
         Else
             ' NONE.jpg must exist, because it is the fallback for every team without a flag file.
-            Return New Bitmap(sAppPath & "\Flags\NONE.jpg")
+            Return New Bitmap((sAppPath & "\Flags\NONE.jpg").Replace("\", Path.DirectorySeparatorChar))
         End If
     End Function
 
@@ -293,7 +293,7 @@ Module modMain
             Dim counter As Integer
 
             For counter = 0 To indexGem
-                List.Add(Liste.GetValue(counter))
+                List.Add(Liste(counter).Name)
             Next
         Catch ex As Exception
 
