@@ -124,14 +124,19 @@ Friend Class ProgramDriver
 
     Public Shared Function Open(Of T As Form)() As T
         For Each f As Form In Application.OpenForms
-            If TypeOf f Is T AndAlso f.Visible Then Return DirectCast(f, T)
+            If TypeOf f Is T AndAlso Shown(f) Then Return DirectCast(f, T)
         Next
         Return Nothing
     End Function
 
+    ' Visible and done loading: a screen's Load may pump messages (DoEvents) before its data is in.
+    Private Shared Function Shown(ByVal f As Form) As Boolean
+        Return f.Visible AndAlso CBool(GetType(Form).GetField("shown_raised", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
+    End Function
+
     Public Shared Function MessageBoxForm() As Form
         For Each f As Form In Application.OpenForms
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then Return f
+            If f.GetType().Name = "MessageBoxForm" AndAlso Shown(f) Then Return f
         Next
         Return Nothing
     End Function

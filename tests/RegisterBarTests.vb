@@ -13,6 +13,7 @@ Public Class RegisterBarTests
     <Fact>
     Public Sub ShortcutsOpenAGroupAllGroupsAndARound()
         Dim groupTeams, groupGames, allGroups, round16 As List(Of String)
+        ProgramDriver.RemoveDatabase()
         Dim driver As New ProgramDriver()
         driver.OnForm(Of frm_Main)(Sub(f) ProgramDriver.ClickShortcut(f.menBar, 0, 0))
         driver.OnForm(Of frm_Group)(Sub(g)
