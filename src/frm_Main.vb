@@ -140,7 +140,8 @@ Public Class frm_Main
                     Dim frm As New frm_Info()
                     'Ende des Programms
                     If frm.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-                        Application.Exit()
+                        ' Posted: under Mono an exit inside Load leaves Application.Run a disposed form.
+                        BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
                     End If
                     ' Leaving here skips UpdateGameData even when the dialog was not cancelled, so
                     ' over-limit shareware data is never refreshed.
