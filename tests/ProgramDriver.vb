@@ -29,9 +29,14 @@ Friend Class ProgramDriver
         Return Wait(Function() Open(Of T)() IsNot Nothing, Sub() action(Open(Of T)()))
     End Function
 
-    ' Waits for a message box, keeps its text in the list and answers it.
+    ' Waits for a message box, keeps its text in the list and answers it once the box has stayed
+    ' open a few ticks (under Mono an answer given as the box appears can be lost).
     Public Function Answer(ByVal result As DialogResult, Optional ByVal texts As List(Of String) = Nothing) As ProgramDriver
-        Return Wait(Function() MessageBoxForm() IsNot Nothing,
+        Dim ticks As Integer = 0
+        Return Wait(Function()
+                        ticks = If(MessageBoxForm() Is Nothing, 0, ticks + 1)
+                        Return ticks > 3
+                    End Function,
                     Sub()
                         Dim box As Form = MessageBoxForm()
                         If texts IsNot Nothing Then texts.Add(MessageText(box))
@@ -72,7 +77,9 @@ Friend Class ProgramDriver
                     failure = New TimeoutException("step " & nextStep & " of " & actions.Count & " never came")
                 End If
                 If failure IsNot Nothing Then
-                    Application.Exit()
+                    ' Open dialogs are cancelled so that their loops end with the program.
+                    Dim dialogs As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToArray()
+                    If dialogs.Length = 0 Then Application.Exit() Else dialogs.Last().DialogResult = DialogResult.Cancel
                     Return
                 End If
                 If nextStep >= actions.Count Then Return
@@ -85,14 +92,12 @@ Friend Class ProgramDriver
                     marshal.BeginInvoke(New Action(Of Object)(AddressOf RunAction), actions(current))
                 Catch ex As Exception
                     If failure Is Nothing Then failure = ex
-                    Application.Exit()
                 End Try
             End Sub
         ' An error inside the program's own handlers fails the script.
         Dim onError As Threading.ThreadExceptionEventHandler =
             Sub(sender, e)
                 If failure Is Nothing Then failure = e.Exception
-                Application.Exit()
             End Sub
         AddHandler Application.ThreadException, onError
         ' With the whole program the script starts with its first screen (before its Load).
@@ -118,7 +123,6 @@ Friend Class ProgramDriver
             DirectCast(action, Action)()
         Catch ex As Exception
             If failure Is Nothing Then failure = ex
-            Application.Exit()
         End Try
     End Sub
 
@@ -187,8 +191,8 @@ Friend Class ProgramDriver
         Click(bar, rects(s).X + 5, content.Y + rects(s).Y - offset + 5)
     End Sub
 
-    ' Clicks row r of a list at x, scrolled into view.
-    Public Shared Sub ClickRow(ByVal list As Resco.Controls.AdvancedList, ByVal r As Integer, Optional ByVal x As Integer = 5)
+    ' Clicks row r of a list at x (and y within the row), scrolled into view.
+    Public Shared Sub ClickRow(ByVal list As Resco.Controls.AdvancedList, ByVal r As Integer, Optional ByVal x As Integer = 5, Optional ByVal y As Integer = 3)
         Dim top As Integer = 0
         For i As Integer = 0 To r - 1
             top += CInt(Member(list, "RowHeight", list.DataRows(i)))
@@ -197,7 +201,7 @@ Friend Class ProgramDriver
             Dim scroll As ScrollBar = DirectCast(Member(list, "m_Bar"), ScrollBar)
             scroll.Value = Math.Min(top, scroll.Maximum - scroll.LargeChange + 1)
         End If
-        Click(list, x, CInt(Member(list, "HeaderHeight")) + top - CInt(Member(list, "ScrollOffset")) + 3)
+        Click(list, x, CInt(Member(list, "HeaderHeight")) + top - CInt(Member(list, "ScrollOffset")) + y)
     End Sub
 
     Public Shared ReadOnly Folder As String = Path.GetDirectoryName(GetType(frm_Main).Assembly.Location)
