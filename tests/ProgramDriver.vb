@@ -13,6 +13,7 @@ Friend Class ProgramDriver
     Private ReadOnly actions As New List(Of Action)
     Private nextStep As Integer
     Private failure As Exception
+    Private marshalHandle As IntPtr
 
     Public Function Wait(ByVal condition As Func(Of Boolean), ByVal action As Action) As ProgramDriver
         conditions.Add(condition)
@@ -68,7 +69,7 @@ Friend Class ProgramDriver
         Dim watch As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
         Dim marshal As New Control()
         marshal.CreateControl()
-        Dim handle As IntPtr = marshal.Handle
+        marshalHandle = marshal.Handle
         Dim timer As New Timer()
         timer.Interval = 50
         AddHandler timer.Tick,
@@ -124,6 +125,12 @@ Friend Class ProgramDriver
         Catch ex As Exception
             If failure Is Nothing Then failure = ex
         End Try
+        ' Mono runs timers and posted calls inside its wait for a message, and a dialog's loop
+        ' notices that the dialog was closed only after a message: an empty one stands in for the
+        ' user's next mouse move.
+        Dim xplat As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+        Dim post As MethodInfo = xplat.GetMethods(BindingFlags.Static Or BindingFlags.NonPublic).First(Function(m) m.Name = "PostMessage" AndAlso m.GetParameters().Length = 4)
+        post.Invoke(Nothing, New Object() {marshalHandle, [Enum].ToObject(post.GetParameters()(1).ParameterType, 0), IntPtr.Zero, IntPtr.Zero})
     End Sub
 
     Public Shared Function Open(Of T As Form)() As T
