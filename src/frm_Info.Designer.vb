@@ -105,9 +105,15 @@ Partial Public Class frm_Info
         Me.pbxLogo.Size = New System.Drawing.Size(216, 104)
         Me.pbxLogo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
         '
+        'tbarMain
+        '
+        ' The device shows the toolbar in the menu bar below the form; here it stands below the panel.
+        Me.tbarMain.Dock = System.Windows.Forms.DockStyle.None
+        Me.tbarMain.Location = New System.Drawing.Point(0, 272)
+        '
         'frm_Info
         '
-        Me.ClientSize = New System.Drawing.Size(266, 273)
+        Me.ClientSize = New System.Drawing.Size(266, 299)
         Me.Controls.Add(Me.pnlInfo)
         Me.Controls.Add(Me.tbarMain)
         Me.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
