@@ -15,6 +15,12 @@ Friend Class ProgramDriver
     Private failure As Exception
     Private marshalHandle As IntPtr
 
+    ' The program's menu sounds go to ALSA's null device: Mono's silent fallback never ends a
+    ' sound, and each one would keep a pool thread spinning.
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("ALSA_CONFIG_PATH", Path.Combine(Folder, "asound.conf"))
+    End Sub
+
     Public Function Wait(ByVal condition As Func(Of Boolean), ByVal action As Action) As ProgramDriver
         conditions.Add(condition)
         actions.Add(action)
