@@ -34,11 +34,6 @@ Public Class MenuTests
         Next
     End Sub
 
-    Private Shared Sub Shot(ByVal f As Form, ByVal name As String)
-        f.Refresh()
-        Diagnostics.Process.Start("import", "-display :88 -window root /tmp/shots4/" & name & ".png").WaitForExit()
-    End Sub
-
     Private Shared Function Scalar(ByVal sql As String) As Object
         Return New SqlCeCommand(sql, clsDBase.conDatabase).ExecuteScalar()
     End Function
@@ -75,7 +70,6 @@ Public Class MenuTests
         Dim d As New ProgramDriver()
         MainMenu(d, 0)
         d.OnForm(Of frm_Info)(Sub(f)
-                                  Shot(f, "1-info")
                                   owner = f.lblOwnerName.Text
                                   state = f.lblLicenseInfo.Text
                                   version = f.lblVersNr.Text
@@ -104,7 +98,6 @@ Public Class MenuTests
         Dim d As ProgramDriver = NewCup({1, 2, 1}, {49, 1, 0})
         MainMenu(d, 1)
         d.OnForm(Of frm_Overview)(Sub(f)
-                                      Shot(f, "2-overview")
                                       title = f.ladvCups.DataRows(0)(1) & ", " & f.ladvCups.DataRows(0)(3)
                                       bars = {f.prgrBarFirstRound.Value, f.prgrBarFirstRound.Maximum, f.prgrBarLastRound.Value, f.prgrBarLastRound.Maximum, f.prgrBarTotal.Value}
                                       total = f.lbl_TotalGames.Text
@@ -147,7 +140,6 @@ Public Class MenuTests
                                       ProgramDriver.Press(b)
                                   Next
                                   row = f.ladvFinals.DataRows(1)(5) & "/" & f.ladvFinals.DataRows(1)(7)
-                                  Shot(f, "3-tips")
                                   ProgramDriver.ClickRow(f.ladvFinals, 1)
                                   ProgramDriver.Press(f.ButtonEx4)
                                   ProgramDriver.Press(f.cmdCancel)
@@ -220,12 +212,10 @@ Public Class MenuTests
         MainMenu(d, 4)
         d.OnForm(Of frm_Lots)(Sub(f)
                                   rows = f.ladvCups.DataRows.Count
-                                  Shot(f, "4-lots")
                                   ChooseRank(f, 1, 4)
                                   ' Rank 1 is not open to teams tied on rank 2: the row keeps 4.
                                   ChooseRank(f, 1, 1)
                                   ChooseRank(f, 2, 3)
-                                  Shot(f, "4b-lots-chosen")
                                   ProgramDriver.Press(f.cmdSave)
                               End Sub)
         d.Wait(Function() ProgramDriver.Open(Of frm_Lots)() Is Nothing, Sub() ProgramDriver.Press(frmMain.cmdExit))
@@ -306,8 +296,7 @@ Public Class MenuTests
         MainMenu(d, 5)
         d.Answer(DialogResult.Yes, texts)
         d.Answer(DialogResult.Yes, texts)
-        d.Wait(Function() ProgramDriver.MessageBoxForm() Is Nothing, Sub() Shot(frmMain, "5-after-reset-cup"))
-        d.Do(Sub() ProgramDriver.Press(frmMain.cmdExit))
+        d.Wait(Function() ProgramDriver.MessageBoxForm() Is Nothing, Sub() ProgramDriver.Press(frmMain.cmdExit))
         d.RunProgram()
         Assert.Equal({clsLang.getMessage("msgQ_ResetCup"), clsLang.getMessage("msgQ_RestTipps")}, texts.ToArray())
         Assert.Equal({0L, 0L, 0L, 0L, 0L}, {Count("tblGames WHERE NOT fldTeam1Goals = -1"), Count("tblGroups WHERE NOT fldPoints = -1"),
