@@ -1,4 +1,3 @@
-Imports System.Data.SqlServerCe
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -34,24 +33,13 @@ Public Class MenuTests
         Next
     End Sub
 
-    Private Shared Function Scalar(ByVal sql As String) As Object
-        Return New SqlCeCommand(sql, clsDBase.conDatabase).ExecuteScalar()
-    End Function
-
     ' A new cup with the given results entered through the program's own UpdateGame: each is
     ' {game, goals 1, goals 2}; group A's games are 1, 2, 17, 18, 33, 34.
     Private Shared Function NewCup(ByVal ParamArray results()() As Integer) As ProgramDriver
         ProgramDriver.RemoveDatabase()
         Dim d As New ProgramDriver()
         d.OnForm(Of frm_Main)(Sub(f)
-                                  For Each r As Integer() In results
-                                      Dim cmd As New SqlCeCommand("SELECT fldGameType, fldTeam1ID, fldTeam2ID FROM tblGames WHERE fldGameID = " & r(0), clsDBase.conDatabase)
-                                      Dim rdr As SqlCeDataReader = cmd.ExecuteReader()
-                                      rdr.Read()
-                                      Dim type As String = rdr("fldGameType"), t1 As String = rdr("fldTeam1ID"), t2 As String = rdr("fldTeam2ID")
-                                      rdr.Close()
-                                      clsMatches.UpdateGame(type, r(0), t1, r(1), t2, r(2))
-                                  Next
+                                  ResultTests.Save(results)
                                   f.LoadCup()
                               End Sub)
         Return d
@@ -149,11 +137,11 @@ Public Class MenuTests
         d.RunProgram()
         Assert.True(settingsShown)
         Assert.Equal(Environment.UserName, name)
-        Assert.Equal(Environment.UserName, Scalar("SELECT fldName FROM tblTippSettings WHERE fldPtsMatch = 5 AND fldPtsDiff = 3"))
+        Assert.Equal(Environment.UserName, StartJobsTests.Sql("SELECT fldName FROM tblTippSettings WHERE fldPtsMatch = 5 AND fldPtsDiff = 3"))
         ' Knockout stage: 5 headings and 16 games; by group and by match: 8 headings and 48 games.
         Assert.Equal({21, 56, 56}, views.ToArray())
         Assert.Equal("2 : 1/5", row)
-        Assert.Equal("2:1:5", Scalar("SELECT fldTeam1Tipp || ':' || fldTeam2Tipp || ':' || fldPoints FROM tblTipp WHERE fldGameID = 1"))
+        Assert.Equal("2:1:5", StartJobsTests.Sql("SELECT fldTeam1Tipp || ':' || fldTeam2Tipp || ':' || fldPoints FROM tblTipp WHERE fldGameID = 1"))
     End Sub
 
     <Fact>
@@ -195,7 +183,7 @@ Public Class MenuTests
         d.Wait(Function() ProgramDriver.Open(Of frm_Tipp)() Is Nothing, Sub() ProgramDriver.Press(frmMain.cmdExit))
         d.RunProgram()
         Assert.Equal({clsLang.getMessage("msgErr_PointsNotEqual"), clsLang.getMessage("msgInf_SettingsSaved")}, texts.ToArray())
-        Assert.Equal("4,2", Scalar("SELECT group_concat(fldPoints) FROM (SELECT fldPoints FROM tblTipp ORDER BY fldGameID)"))
+        Assert.Equal("4,2", StartJobsTests.Sql("SELECT group_concat(fldPoints) FROM (SELECT fldPoints FROM tblTipp ORDER BY fldGameID)"))
         Assert.Equal("2/6", score)
     End Sub
 
@@ -221,10 +209,10 @@ Public Class MenuTests
         d.Wait(Function() ProgramDriver.Open(Of frm_Lots)() Is Nothing, Sub() ProgramDriver.Press(frmMain.cmdExit))
         d.RunProgram()
         Assert.Equal(4, rows)
-        Dim first As String = Scalar("SELECT fldTeamID FROM tblToss ORDER BY fldGroupNumber LIMIT 1")
-        Assert.Equal(4L, Scalar("SELECT fldGroupRank FROM tblToss WHERE fldTeamID = '" & first & "'"))
-        Assert.Equal(4L, Scalar("SELECT fldGroupRank FROM tblGroups WHERE fldTeamID = '" & first & "'"))
-        Assert.Equal("1,2,3,4", Scalar("SELECT group_concat(fldGroupRank) FROM (SELECT fldGroupRank FROM tblGroups WHERE fldGroupID = 'A' ORDER BY fldGroupRank)"))
+        Dim first As String = StartJobsTests.Sql("SELECT fldTeamID FROM tblToss ORDER BY fldGroupNumber LIMIT 1")
+        Assert.Equal(4L, StartJobsTests.Sql("SELECT fldGroupRank FROM tblToss WHERE fldTeamID = ?", first))
+        Assert.Equal(4L, StartJobsTests.Sql("SELECT fldGroupRank FROM tblGroups WHERE fldTeamID = ?", first))
+        Assert.Equal("1,2,3,4", StartJobsTests.Sql("SELECT group_concat(fldGroupRank) FROM (SELECT fldGroupRank FROM tblGroups WHERE fldGroupID = 'A' ORDER BY fldGroupRank)"))
     End Sub
 
     <Fact>
@@ -247,12 +235,12 @@ Public Class MenuTests
                End Sub)
         d.Wait(Function() ProgramDriver.Open(Of frm_Group)() Is Nothing, Sub() ProgramDriver.Press(frmMain.cmdExit))
         d.RunProgram()
-        Dim last As String = Scalar("SELECT fldTeamID FROM tblToss WHERE fldGroupRank = 4")
+        Dim last As String = StartJobsTests.Sql("SELECT fldTeamID FROM tblToss WHERE fldGroupRank = 4")
         Assert.Equal(GetTeamName(last), after)
     End Sub
 
     Private Shared Function Count(ByVal where As String) As Long
-        Return Scalar("SELECT COUNT(*) FROM " & where)
+        Return StartJobsTests.Sql("SELECT COUNT(*) FROM " & where)
     End Function
 
     ' Tips 1:0 for game 1 on the tips screen (opened from the main menu) and closes it.
@@ -285,7 +273,7 @@ Public Class MenuTests
         Assert.Equal(0L, Count("tblGames WHERE fldGameType = 'AGroup' AND NOT fldTeam1Goals = -1"))
         Assert.Equal(0L, Count("tblGroups WHERE fldGroupID = 'A' AND NOT fldPoints = -1"))
         Assert.Equal(0L, Count("tblToss"))
-        Assert.Equal("1:0:0", Scalar("SELECT fldTeam1Tipp || ':' || fldTeam2Tipp || ':' || fldPoints FROM tblTipp"))
+        Assert.Equal("1:0:0", StartJobsTests.Sql("SELECT fldTeam1Tipp || ':' || fldTeam2Tipp || ':' || fldPoints FROM tblTipp"))
     End Sub
 
     <Fact>

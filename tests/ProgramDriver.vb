@@ -125,6 +125,8 @@ Friend Class ProgramDriver
         End Try
     End Sub
 
+    Private Shared ReadOnly PostMessage As MethodInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethods(BindingFlags.Static Or BindingFlags.NonPublic).First(Function(m) m.Name = "PostMessage" AndAlso m.GetParameters().Length = 4)
+
     Private Sub RunAction(ByVal action As Object)
         Try
             DirectCast(action, Action)()
@@ -134,9 +136,7 @@ Friend Class ProgramDriver
         ' Mono runs timers and posted calls inside its wait for a message, and a dialog's loop
         ' notices that the dialog was closed only after a message: an empty one stands in for the
         ' user's next mouse move.
-        Dim xplat As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
-        Dim post As MethodInfo = xplat.GetMethods(BindingFlags.Static Or BindingFlags.NonPublic).First(Function(m) m.Name = "PostMessage" AndAlso m.GetParameters().Length = 4)
-        post.Invoke(Nothing, New Object() {marshalHandle, [Enum].ToObject(post.GetParameters()(1).ParameterType, 0), IntPtr.Zero, IntPtr.Zero})
+        PostMessage.Invoke(Nothing, New Object() {marshalHandle, [Enum].ToObject(PostMessage.GetParameters()(1).ParameterType, 0), IntPtr.Zero, IntPtr.Zero})
     End Sub
 
     Public Shared Function Open(Of T As Form)() As T

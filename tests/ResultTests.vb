@@ -10,19 +10,14 @@ Public Class ResultTests
         ProgramDriver.RemoveDatabase()
     End Sub
 
-    ' A command on the program's own database with values @p0, @p1, ...
-    Private Shared Function Command(ByVal sql As String, ByVal values() As Object) As SqlCeCommand
+    ' Column v of the rows of a query on the program's own database, with values @p0, @p1, ...
+    Private Shared Function Query(ByVal sql As String, ParamArray values() As Object) As List(Of String)
         Dim cmd As New SqlCeCommand(sql, clsDBase.conDatabase)
         For i As Integer = 0 To values.Length - 1
             cmd.Parameters.AddWithValue("@p" & i, values(i))
         Next
-        Return cmd
-    End Function
-
-    ' Column v of the rows of a query.
-    Private Shared Function Query(ByVal sql As String, ParamArray values() As Object) As List(Of String)
         Dim result As New List(Of String)
-        Dim reader As SqlCeDataReader = Command(sql, values).ExecuteReader()
+        Dim reader As SqlCeDataReader = cmd.ExecuteReader()
         While reader.Read()
             result.Add(reader("v").ToString())
         End While
@@ -40,11 +35,11 @@ Public Class ResultTests
     End Function
 
     Private Shared Sub SetTeams(ByVal game As Integer, ByVal team1 As String, ByVal team2 As String)
-        Command("UPDATE tblGames SET fldTeam1ID = @p0, fldTeam2ID = @p1 WHERE fldYearID = @p2 AND fldGameID = @p3", {team1, team2, wkCurrCup, game}).ExecuteNonQuery()
+        StartJobsTests.Sql("UPDATE tblGames SET fldTeam1ID = ?, fldTeam2ID = ? WHERE fldYearID = ? AND fldGameID = ?", team1, team2, wkCurrCup, game)
     End Sub
 
     ' Saves results ({game, goals 1, goals 2}) as the result screen does, for the teams the match holds.
-    Private Shared Sub Save(ParamArray results()() As Integer)
+    Friend Shared Sub Save(ParamArray results()() As Integer)
         For Each r As Integer() In results
             Dim game As String() = Query("SELECT fldGameType || '|' || fldTeam1ID || '|' || fldTeam2ID AS v FROM tblGames WHERE fldYearID = @p0 AND fldGameID = @p1", wkCurrCup, r(0))(0).Split("|"c)
             clsMatches.UpdateGame(game(0), r(0), game(1), r(1), game(2), r(2))
@@ -214,11 +209,11 @@ Public Class ResultTests
     Public Sub TipsScoreTheExactResultTheOutcomeOrNothing()
         Dim points As New List(Of String)
         InNewCup(Sub()
-                     Command("INSERT INTO tblTippSettings (fldYearID, fldName, fldPtsMatch, fldPtsDiff) VALUES (@p0, 'Tipper', 5, 3)", {wkCurrCup}).ExecuteNonQuery()
+                     StartJobsTests.Sql("INSERT INTO tblTippSettings (fldYearID, fldName, fldPtsMatch, fldPtsDiff) VALUES (?, 'Tipper', 5, 3)", wkCurrCup)
                      wkTippPlayer = GetTippPlayer()
                      ' Tips for games 1, 2, 3, 4 and 17.
                      For Each tip As Integer() In {({1, 2, 1}), ({2, 3, 1}), ({3, 0, 0}), ({4, 1, 0}), ({17, -1, 0})}
-                         Command("INSERT INTO tblTipp (fldYearID, fldName, fldGameID, fldTeam1Tipp, fldTeam2Tipp, fldPoints) VALUES (@p0, 'Tipper', @p1, @p2, @p3, 0)", {wkCurrCup, tip(0), tip(1), tip(2)}).ExecuteNonQuery()
+                         StartJobsTests.Sql("INSERT INTO tblTipp (fldYearID, fldName, fldGameID, fldTeam1Tipp, fldTeam2Tipp, fldPoints) VALUES (?, 'Tipper', ?, ?, ?, 0)", wkCurrCup, tip(0), tip(1), tip(2))
                      Next
                      Save({1, 2, 1}, {2, 2, 0}, {3, 1, 1}, {4, 0, 1}, {17, 1, 0})
                      points.AddRange(Query("SELECT fldPoints AS v FROM tblTipp ORDER BY fldGameID"))
