@@ -138,6 +138,7 @@ Public Class frm_Finals
             frmMain.LoadCup()
 
         End If
+        frmGame.Dispose()
 
     End Sub
 

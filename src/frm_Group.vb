@@ -292,6 +292,7 @@ Public Class frm_Group
             LoadData()
             frmMain.LoadCup()
         End If
+        l_frmBet.Dispose()
 
     End Sub
 

@@ -143,6 +143,7 @@ Public Class frm_Main
                         ' Posted: under Mono an exit inside Load leaves Application.Run a disposed form.
                         BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
                     End If
+                    frm.Dispose()
                     ' Leaving here skips UpdateGameData even when the dialog was not cancelled, so
                     ' over-limit shareware data is never refreshed.
                     Exit Sub
@@ -394,6 +395,7 @@ Public Class frm_Main
                 'Menüindex
                 menBar.SelectedIndex = idx
             End If
+            frm.Dispose()
 
         End If
     End Sub
@@ -508,6 +510,7 @@ Public Class frm_Main
                         Dim frm As New frm_Info()
                         clsfull = New clsFullScreen(frm)
                         If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then Call LoadCup()
+                        frm.Dispose()
                     Case 1
                         Cursor.Current = Cursors.WaitCursor
                         Dim frm As New frm_Overview()
@@ -526,6 +529,7 @@ Public Class frm_Main
                             frmUpdate = New frm_Update()
                             clsfull = New clsFullScreen(frmUpdate)
                             If frmUpdate.ShowDialog() = Windows.Forms.DialogResult.OK Then Call LoadCup()
+                            frmUpdate.Dispose()
                         End If
 
                     Case 3
@@ -533,6 +537,7 @@ Public Class frm_Main
                         Dim frm As New frm_Tipp()
                         clsfull = New clsFullScreen(frm)
                         frm.ShowDialog()
+                        frm.Dispose()
                     Case 4
                         Cursor.Current = Cursors.WaitCursor
                         Dim frm As New frm_Lots("All")

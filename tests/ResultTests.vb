@@ -124,6 +124,32 @@ Public Class ResultTests
         Assert.Equal("GER|S58", Teams(61))
     End Sub
 
+    ' Under Mono a result screen left to the finalizer together with the message box it showed
+    ' takes the program down, so the screen is disposed as it closes.
+    <Fact>
+    Public Sub TheResultScreenThatShowedTheTossMessageIsDisposedWhenItCloses()
+        ProgramDriver.RemoveDatabase()
+        Dim disposed As Boolean = False
+        Dim d As New ProgramDriver()
+        d.OnForm(Of frm_Main)(Sub(f)
+                                  Save({1, 1, 0}, {2, 0, 0}, {17, 1, 0}, {18, 0, 0}, {33, 0, 1})
+                                  ProgramDriver.ClickShortcut(f.menBar, 0, 0)
+                              End Sub)
+        d.OnForm(Of frm_Group)(Sub(g) ProgramDriver.ClickRow(g.ladvGroupGames, 5, 60))
+        d.OnForm(Of frm_Game)(Sub(g) AddHandler g.Disposed, Sub() disposed = True)
+        Enter(d, "0", "0")
+        d.Answer(DialogResult.OK)
+        d.Wait(Function() ProgramDriver.Open(Of frm_Game)() Is Nothing AndAlso ProgramDriver.Open(Of frm_Group)() IsNot Nothing,
+               Sub()
+                   Assert.True(disposed)
+                   GC.Collect()
+                   GC.WaitForPendingFinalizers()
+                   ProgramDriver.Press(ProgramDriver.Open(Of frm_Group)().cmdBack)
+               End Sub)
+        d.Wait(Function() ProgramDriver.Open(Of frm_Group)() Is Nothing, Sub() ProgramDriver.Press(frmMain.cmdExit))
+        d.RunProgram()
+    End Sub
+
     ' Group A is Germany (A1), Costa Rica (A2), Poland (A3) and Ecuador (A4); its matches are
     ' 1 (A1-A2), 2 (A3-A4), 17 (A1-A3), 18 (A4-A2), 33 (A4-A1) and 34 (A2-A3).
     <Fact>
