@@ -64,7 +64,11 @@ Friend Class ProgramDriver
         Dim worker As New Threading.Thread(Sub() RunHere(program, seconds, withMain))
         worker.SetApartmentState(Threading.ApartmentState.STA)
         worker.Start()
-        worker.Join()
+        ' A program that hangs in its own code never reaches the script's timeout: it is stopped.
+        If Not worker.Join(TimeSpan.FromSeconds(seconds + 30)) Then
+            worker.Abort()
+            Throw New TimeoutException("The program hung at step " & nextStep & " of " & actions.Count)
+        End If
         If failure IsNot Nothing Then Throw New Exception("The script failed: " & failure.ToString(), failure)
         If nextStep < actions.Count Then Throw New Exception("The program ended at step " & nextStep & " of " & actions.Count)
     End Sub
