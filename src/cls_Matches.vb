@@ -350,8 +350,8 @@ Public Class cls_Matches
     dr.Dispose()
 
 
-    ssql = "SELECT COUNT(*) FROM tblGames WHERE SUBSTRING(fldGameType,1,1) = '"
-    ssql = ssql & sGameType.Substring(0, 1) & "' AND fldYearID = '" & wkCurrCup & "' AND NOT fldTeam1Goals = -1"
+    ssql = "SELECT COUNT(*) FROM tblGames WHERE fldGameType = '"
+    ssql = ssql & sGameType & "' AND fldYearID = '" & wkCurrCup & "' AND NOT fldTeam1Goals = -1"
     cmdRead = New SqlServerCe.SqlCeCommand(ssql, clsDBase.conDatabase)
     ' iGrpCount ends as the number of round-robin games among the group's teams, (n-1) + (n-2) +
     ' ... + 1. For example, 4 teams give 3 + 2 + 1 = 6. It starts from its default of 0 and
@@ -365,9 +365,9 @@ Public Class cls_Matches
     End While
 
     ' The group counts as finished (bIsDoneAll) only when the played games equal that round-robin
-    ' count. Played games are those whose type starts with the group letter and whose
-    ' fldTeam1Goals is not -1. Both the coin toss and the filling of the round of sixteen wait for
-    ' this.
+    ' count. Played games are those of the group's own type (e.g. "FGroup", not the final "Fin")
+    ' whose fldTeam1Goals is not -1. Both the coin toss and the filling of the round of sixteen
+    ' wait for this.
     iDRank = cmdRead.ExecuteScalar
     If iDRank = iGrpCount Then
       bIsDoneAll = True
@@ -610,11 +610,15 @@ Public Class cls_Matches
                     End While
                     dr.Close()
                     dr.Dispose()
+                    cmdRead = New SqlServerCe.SqlCeCommand("SELECT COUNT(*) FROM tblGroups WHERE fldGroupRank = 1 AND fldYearID = @YearID AND fldGroupID = @GroupID", clsDBase.conDatabase)
+                    cmdRead.Parameters.AddWithValue("@YearID", wkCurrCup)
+                    cmdRead.Parameters.AddWithValue("@GroupID", sGameType.Substring(0, 1))
+                    If cmdRead.ExecuteScalar.ToString = RCount.ToString Then bIsToss = True
 
-                    ' bIsToss is set only when a new toss row was inserted; the message is then
-                    ' shown and the method ends. If every tied team already had a row, their
-                    ' stored ranks are applied and the loop runs again on whichever teams are then
-                    ' on the rank.
+                    ' bIsToss is set when a new toss row was inserted or when the stored ranks still
+                    ' leave the teams level (no lots drawn yet); the message is then shown and the
+                    ' method ends. If the stored ranks split the tie, the loop runs again on
+                    ' whichever teams are then on the rank.
                     If bIsToss Then
                       MessageBox.Show(clsLang.getMessage("msgInf_NoFirst_Toss"), clsLang.getMessage("msgCapt_Toss"))
                       If UpdateRegisters(sGameType) Then
@@ -864,6 +868,10 @@ Public Class cls_Matches
                     End While
                     dr.Close()
                     dr.Dispose()
+                    cmdRead = New SqlServerCe.SqlCeCommand("SELECT COUNT(*) FROM tblGroups WHERE fldGroupRank = 2 AND fldYearID = @YearID AND fldGroupID = @GroupID", clsDBase.conDatabase)
+                    cmdRead.Parameters.AddWithValue("@YearID", wkCurrCup)
+                    cmdRead.Parameters.AddWithValue("@GroupID", sGameType.Substring(0, 1))
+                    If cmdRead.ExecuteScalar.ToString = RCount.ToString Then bIsToss = True
 
                     If bIsToss Then
                       MessageBox.Show(clsLang.getMessage("msgInf_NoSecond_Toss"), clsLang.getMessage("msgCapt_Toss"))
@@ -1106,6 +1114,10 @@ Public Class cls_Matches
                     End While
                     dr.Close()
                     dr.Dispose()
+                    cmdRead = New SqlServerCe.SqlCeCommand("SELECT COUNT(*) FROM tblGroups WHERE fldGroupRank = 3 AND fldYearID = @YearID AND fldGroupID = @GroupID", clsDBase.conDatabase)
+                    cmdRead.Parameters.AddWithValue("@YearID", wkCurrCup)
+                    cmdRead.Parameters.AddWithValue("@GroupID", sGameType.Substring(0, 1))
+                    If cmdRead.ExecuteScalar.ToString = RCount.ToString Then bIsToss = True
 
                     If bIsToss Then
                       MessageBox.Show(clsLang.getMessage("msgInf_NoThird_Toss"), clsLang.getMessage("msgCapt_Toss"))
@@ -1120,7 +1132,7 @@ Public Class cls_Matches
                     ssql = ssql & wkCurrCup & "' AND fldGroupID = '" & sGameType.Substring(0, 1) & "'"
                     cmdRead = New SqlServerCe.SqlCeCommand(ssql, clsDBase.conDatabase)
                     cmdRead.ExecuteNonQuery()
-                    Return True
+                    Exit While
                   End If
                 Else
                   RCount = cmdRead.ExecuteScalar.ToString
@@ -1387,6 +1399,8 @@ Public Class cls_Matches
         MessageBox.Show(ex.Message)
       End Try
     End While
+    dr.Close()
+    dr.Dispose()
 
     If bIsEmpty Then
       'Print Last

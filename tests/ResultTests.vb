@@ -181,6 +181,11 @@ Public Class ResultTests
                      ' difference, Poland scored more.
                      Save({1, 1, 0}, {34, 1, 1}, {17, 1, 0}, {33, 0, 1}, {18, 0, 2}, {2, 3, 1})
                      Assert.Equal("1 GER,2 POL,3 CRC,4 ECU", Ranks("A"))
+                     ' Poland and Ecuador draw 1:1 and have the same goal difference; Poland
+                     ' scored more. The finished group still fills the round of 16.
+                     Save({1, 1, 0}, {2, 1, 1}, {17, 3, 1}, {33, 0, 2}, {18, 0, 1}, {34, 1, 0})
+                     Assert.Equal("1 GER,2 CRC,3 POL,4 ECU", Ranks("A"))
+                     Assert.Equal("GER|ZB", Teams(49))
                  End Sub)
     End Sub
 
@@ -193,9 +198,12 @@ Public Class ResultTests
                                                     tossBefore = String.Join(",", Query("SELECT fldTeamID AS v FROM tblToss"))
                                                     Save({34, 0, 0})
                                                     Assert.Equal("CRC 2,ECU 2,POL 2", String.Join(",", Query("SELECT fldTeamID || ' ' || fldCalcRank AS v FROM tblToss WHERE fldYearID = @p0 AND fldGroupID = 'A' ORDER BY fldTeamID", wkCurrCup)))
-                                                End Sub, 1)
+                                                    ' A result saved again before the lots are drawn asks for them again.
+                                                    Save({34, 0, 0})
+                                                    Assert.Equal("ZA", Teams(51).Split("|"c)(1))
+                                                End Sub, 2)
         Assert.Equal("", tossBefore)
-        Assert.Equal({clsLang.getMessage("msgInf_NoSecond_Toss")}, texts.ToArray())
+        Assert.Equal({clsLang.getMessage("msgInf_NoSecond_Toss"), clsLang.getMessage("msgInf_NoSecond_Toss")}, texts.ToArray())
     End Sub
 
     <Fact>
