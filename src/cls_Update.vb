@@ -27,11 +27,16 @@ Public Class cls_Update
                 ' Zählen der bisher gelesenen Bytes und bis zum Ende noch offenen Bytes.
                 numBytesRead += n
                 numBytesToRead -= n
+                ' A full buffer is doubled, so that a file of any size is read to its end.
+                If numBytesToRead = 0 Then
+                    ReDim Preserve totalBytes(totalBytes.Length * 2 - 1)
+                    numBytesToRead = totalBytes.Length - numBytesRead
+                End If
                 frmUpdate.ProgressBarEx1.Value = 60
             End While
 
             ' Hier wird die gelesene Datei lokal gespeichert.
-            Dim SaveFile As New FileStream(retFile, FileMode.OpenOrCreate, FileAccess.Write)
+            Dim SaveFile As New FileStream(retFile, FileMode.Create, FileAccess.Write)
             SaveFile.Write(totalBytes, 0, numBytesRead)
             stream.Close()
             SaveFile.Close()

@@ -202,6 +202,7 @@ Public Class frm_Update
             Dim myCommand As New System.Data.SqlServerCe.SqlCeCommand
             Dim myCmdText As String
             myCommand.Connection = clsDBase.conDatabase
+            myCommand.Transaction = myTrans
 
             '/* tblGroups */
             For Each tblGroupsRow As DataRow In myData.Tables("tblGroups").Rows
@@ -303,6 +304,7 @@ Public Class frm_Update
                     myCmdText = myCmdText & " AND fldGameID = ?"
 
                     myCommand = New System.Data.SqlServerCe.SqlCeCommand(myCmdText, clsDBase.conDatabase)
+                    myCommand.Transaction = myTrans
                     BindCommand(myCommand, myCmdText, iTippScore(Points), wkTippPlayer, wkCurrCup, tblGamesRow("fldGameID"))
                     myCommand.ExecuteNonQuery()
                 End While
@@ -329,6 +331,9 @@ Public Class frm_Update
                             myCmdText = myCmdText & " AND fldLangID = ?"
                             myCmdText = myCmdText & " AND fldRegisterID = ?"
                             myCmdText = myCmdText & " AND fldShortCutTag = ?"
+                            ' A command of its own: myCommand still feeds the open reader.
+                            myCommand = New System.Data.SqlServerCe.SqlCeCommand(myCmdText, clsDBase.conDatabase)
+                            myCommand.Transaction = myTrans
                             BindCommand(myCommand, myCmdText, GetRegisterCaption(ltbl_ShortCuts("fldCupID"), ltbl_ShortCuts("fldShortCutTag")), _
                                 ltbl_ShortCuts("fldCupID"), ltbl_ShortCuts("fldLangID"), ltbl_ShortCuts("fldRegisterID"), ltbl_ShortCuts("fldShortCutTag"))
                             myCommand.ExecuteNonQuery()

@@ -65,6 +65,25 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub ALargeDownloadIsSavedWholeOverALongerOldFile()
+        StartJobsTests.FirstStart()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "results-" & Port)
+        Directory.CreateDirectory(folder)
+        ' A file of over 100 KB, and an older download left in the program folder that is longer still.
+        Dim text As String = File.ReadAllText(Path.Combine(ServerFiles, "WC2006_results.Cres")).Replace("?>", "?><!--" & New String("x"c, 150000) & "-->")
+        File.WriteAllText(Path.Combine(folder, "WC2006_results.Cres"), text)
+        File.WriteAllText(Downloaded, text & New String(" "c, 1000) & "<broken>")
+        Dim server As HttpListener = ResultsServer.Start(Port, folder)
+        Try
+            Assert.Equal("The update is complete.", RunUpdate(0))
+        Finally
+            server.Close()
+            Directory.Delete(folder, True)
+        End Try
+        Assert.Equal("GER 4:2", Game1())
+    End Sub
+
+    <Fact>
     Public Sub LocalUpdateLoadsTheChosenFile()
         StartJobsTests.FirstStart()
         File.Copy(Path.Combine(ServerFiles, "WC2006_results.Cres"), Downloaded, True)

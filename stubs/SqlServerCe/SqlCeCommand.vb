@@ -11,6 +11,8 @@ Namespace System.Data.SqlServerCe
         Public Property CommandText As String = ""
         Public Property CommandType As Global.System.Data.CommandType = Global.System.Data.CommandType.Text
         Public Property Connection As SqlCeConnection
+        'SQLite runs every command of a connection inside its open transaction, whether given or not
+        Public Property Transaction As SqlCeTransaction
         'Kept when CommandText changes, as callers reuse them for the next statement
         Public ReadOnly Property Parameters As New SqlCeParameterCollection
 
