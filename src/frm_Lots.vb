@@ -164,10 +164,10 @@ Public Class frm_Lots
 
         Dim oRow As Resco.Controls.Row
         Dim i As Integer = 0
-        ' i counts the team rows in the clicked row's group.
+        ' i counts the team rows in the clicked row's group that share its calculated rank.
         For Each oRow In ladvCups.DataRows
             If oRow.TemplateIndex = 0 Then Continue For
-            If oRow(9) = e.DataRow(9) Then
+            If oRow(9) = e.DataRow(9) And oRow(2) = e.DataRow(2) Then
                 i = i + 1
             End If
         Next

@@ -216,6 +216,29 @@ Public Class MenuTests
     End Sub
 
     <Fact>
+    Public Sub LotsKeepATeamToTheRanksItIsLevelOn()
+        ' Germany and Costa Rica, and Poland and Ecuador, are level in every respect: once the lots
+        ' for rank 1 are in, those for rank 3 are asked for.
+        Dim d As ProgramDriver = NewCup({1, 0, 0}, {2, 0, 0}, {17, 1, 0}, {33, 0, 1}, {18, 0, 1}, {34, 1, 0}).Answer(DialogResult.OK)
+        d.OnForm(Of frm_Main)(Sub(f)
+                                  StartJobsTests.Sql("UPDATE tblToss SET fldGroupRank = 2 WHERE fldTeamID = 'CRC'")
+                                  ResultTests.Save({34, 1, 0})
+                              End Sub)
+        d.Answer(DialogResult.OK)
+        MainMenu(d, 4)
+        d.OnForm(Of frm_Lots)(Sub(f)
+                                  Assert.Equal(5, f.ladvCups.DataRows.Count)
+                                  ' Rank 3 is not open to Germany, level on rank 1 only.
+                                  Dim germany As Integer = f.ladvCups.DataRows.ToList().FindIndex(Function(r) "GER".Equals(r(8)))
+                                  ChooseRank(f, germany, 3)
+                                  ProgramDriver.Press(f.cmdSave)
+                              End Sub)
+        d.Wait(Function() ProgramDriver.Open(Of frm_Lots)() Is Nothing, Sub() ProgramDriver.Press(frmMain.cmdExit))
+        d.RunProgram()
+        Assert.Equal(1L, StartJobsTests.Sql("SELECT fldGroupRank FROM tblToss WHERE fldTeamID = 'GER'"))
+    End Sub
+
+    <Fact>
     Public Sub GroupLotsRankTheGroupAgain()
         Dim after As String = ""
         Dim d As ProgramDriver = TiedGroupA()
