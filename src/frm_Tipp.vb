@@ -273,8 +273,8 @@ Partial Public Class frm_Tipp
         Dim wkPtsMatch As Integer = CInt(dtvTippSettings.Items("txtPtsMatch").Text)
         Dim wkPtsDiff As Integer = CInt(dtvTippSettings.Items("txtPtsDiff").Text)
 
-        ' A new player gets a settings row. Otherwise the row is found by the old name before the
-        ' name is replaced.
+        ' A new player gets a settings row. Otherwise the row, and the player's tipp rows, are found
+        ' by the old name before the name is replaced.
         If wkTippPlayer = "NOTIPPPLAYER" Then
             wkCommand = "INSERT INTO tblTippSettings (fldYearID, fldName, fldPtsMatch, fldPtsDiff) VALUES ('"
             wkCommand = wkCommand & wkCurrCup & "', '"
@@ -293,16 +293,23 @@ Partial Public Class frm_Tipp
             wkCommand = wkCommand & wkTippPlayer.Replace("'", "''") & "'"
             cmd = New System.Data.SqlServerCe.SqlCeCommand(wkCommand, clsDBase.conDatabase)
             cmd.ExecuteNonQuery()
+            cmd = New System.Data.SqlServerCe.SqlCeCommand("UPDATE tblTipp SET fldName = @NewName WHERE fldYearID = @YearID AND fldName = @OldName", clsDBase.conDatabase)
+            cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@NewName", dtvTippSettings.Items("txtName").Text))
+            cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@YearID", wkCurrCup))
+            cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@OldName", wkTippPlayer))
+            cmd.ExecuteNonQuery()
             wkTippPlayer = dtvTippSettings.Items("txtName").Text
         End If
 
-        wkCommand = "UPDATE tblTipp SET fldPoints = "
+        wkCommand = "UPDATE tblTipp SET fldPoints = -"
         wkCommand = wkCommand & wkPtsMatch & " WHERE fldYearID = '"
         wkCommand = wkCommand & wkCurrCup & "' AND fldName = '"
         wkCommand = wkCommand & wkTippPlayer.Replace("'", "''") & "' AND fldPoints = "
         ' Tipp rows are matched by their stored points, so the old PtsMatch and PtsDiff must still
         ' be in place here. With old 5/3 and new 4/2, rows holding 5 become 4 and rows holding 3
-        ' become 2. Rows with 0 points are left alone.
+        ' become 2. Rows with 0 points are left alone. The exact-score rows are held negative
+        ' until both updates are done, so that with old 5/3 and new 3/1 they are not taken for
+        ' tendency rows.
         wkCommand = wkCommand & PtsMatch
         cmd = New System.Data.SqlServerCe.SqlCeCommand(wkCommand, clsDBase.conDatabase)
         cmd.ExecuteNonQuery()
@@ -313,6 +320,11 @@ Partial Public Class frm_Tipp
         wkCommand = wkCommand & wkTippPlayer.Replace("'", "''") & "' AND fldPoints = "
         wkCommand = wkCommand & PtsDiff
         cmd = New System.Data.SqlServerCe.SqlCeCommand(wkCommand, clsDBase.conDatabase)
+        cmd.ExecuteNonQuery()
+
+        cmd = New System.Data.SqlServerCe.SqlCeCommand("UPDATE tblTipp SET fldPoints = -fldPoints WHERE fldYearID = @YearID AND fldName = @Name AND fldPoints < 0", clsDBase.conDatabase)
+        cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@YearID", wkCurrCup))
+        cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@Name", wkTippPlayer))
         cmd.ExecuteNonQuery()
 
         ' The old values are replaced only now, because the two updates above select rows by them.
