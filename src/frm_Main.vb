@@ -84,7 +84,8 @@ Public Class frm_Main
                                     sSQL = sSQL & "' AND fldLangID = '" & SqlText(rdr.Item("fldLangID")) & "'" & " AND fldRegisterID = '"
                                     sSQL = sSQL & SqlText(rdr.Item("fldRegisterID"))
                                     sSQL = sSQL & "' AND fldShortCutTag = '" & SqlText(rdr.Item("fldShortCutTag")) & "'"
-                                    cmd.CommandText = sSQL
+                                    ' A command of its own: cmd still feeds the open reader.
+                                    cmd = New SqlCeCommand(sSQL, clsDBase.conDatabase)
                                     cmd.ExecuteNonQuery()
                                 End If
                             Catch exp As Exception
@@ -180,7 +181,10 @@ Public Class frm_Main
         'Gruppenspiele raus
         Dim strSQL As String = "DELETE FROM tblGames WHERE fldYearID = '" & _
                                 SqlText(wkCurrCup) & "'"
+        ' The games are deleted and imported in one transaction, so a failed import keeps them.
+        Dim trans As SqlCeTransaction = clsDBase.conDatabase.BeginTransaction()
         Dim cmd As New SqlCeCommand(strSQL, clsDBase.conDatabase)
+        cmd.Transaction = trans
         ' Games are deleted only for wkCurrCup, while every row in the file is imported whatever
         ' its year.
         cmd.ExecuteNonQuery()
@@ -193,6 +197,7 @@ Public Class frm_Main
 
         strSQL = "SELECT * FROM tblGames"
         Dim da As New SqlCeDataAdapter(strSQL, clsDBase.conDatabase)
+        da.SelectCommand.Transaction = trans
         Application.DoEvents()
         Dim ds As New DataSet
         ' Filling the adapter gives ds the tblGames schema that the imported rows must match.
@@ -208,8 +213,9 @@ Public Class frm_Main
             Next
             Try
                 da.Update(ds.Tables(0))
+                trans.Commit()
             Catch ex As Exception
-
+                trans.Rollback()
             End Try
             da.Dispose()
 
@@ -672,12 +678,14 @@ Public Class frm_Main
         cmd.ExecuteNonQuery()
 
         'teams in Komo. auf Teams setzen
-        strSQL = "UPDATE tblGames SET fldTeam1ID = fldTeam1Type WHERE fldTeam1Type LIKE '_" & SqlText(GroupID) & "'"
+        strSQL = "UPDATE tblGames SET fldTeam1ID = fldTeam1Type WHERE fldTeam1Type LIKE '_" & SqlText(GroupID) & "' AND fldYearID = @CupID"
         cmd = New SqlCeCommand(strSQL, clsDBase.conDatabase)
+        cmd.Parameters.AddWithValue("@CupID", CupID)
         cmd.ExecuteNonQuery()
 
-        strSQL = "UPDATE tblGames SET fldTeam2ID = fldTeam2Type WHERE fldTeam2Type LIKE '_" & SqlText(GroupID) & "'"
+        strSQL = "UPDATE tblGames SET fldTeam2ID = fldTeam2Type WHERE fldTeam2Type LIKE '_" & SqlText(GroupID) & "' AND fldYearID = @CupID"
         cmd = New SqlCeCommand(strSQL, clsDBase.conDatabase)
+        cmd.Parameters.AddWithValue("@CupID", CupID)
         cmd.ExecuteNonQuery()
 
         'Anzahl Winneer, Torschützenkönige etc. auf 0 stellen
@@ -727,7 +735,7 @@ Public Class frm_Main
                     ' fldGameID is written without quotes, so it is compared as a number.
                     strSQL += rdr.Item("fldGameID") & " AND fldName = '"
                     strSQL += wkTippPlayer.Replace("'", "''") & "'"
-                    cmdSel.CommandText = strSQL
+                    cmdSel = New SqlCeCommand(strSQL, clsDBase.conDatabase)
                     cmdSel.ExecuteNonQuery()
                 End While
                 rdr.Close()
@@ -756,7 +764,7 @@ Public Class frm_Main
                     strSQL += rdr.Item("fldGameID") & " AND fldName = '"
                     strSQL += wkTippPlayer.Replace("'", "''") & "'"
 
-                    cmdSel.CommandText = strSQL
+                    cmdSel = New SqlCeCommand(strSQL, clsDBase.conDatabase)
                     cmdSel.ExecuteNonQuery()
                 End While
                 rdr.Close()

@@ -296,7 +296,11 @@ Public Class MenuTests
         Dim texts As New List(Of String)
         Dim d As ProgramDriver = TiedGroupA()
         TipGameOne(d)
-        d.OnForm(Of frm_Main)(Sub(f) ProgramDriver.ClickShortcut(f.menBar, 0, 0))
+        d.OnForm(Of frm_Main)(Sub(f)
+                                  ' A round of 16 match of another stored cup keeps its teams.
+                                  StartJobsTests.Sql("INSERT INTO tblGames (fldYearID, fldGameID, fldGameType, fldGameDate, fldGameStadium, fldTeam1Type, fldTeam1ID, fldTeam2Type, fldTeam2ID) VALUES ('WC2010', 49, '8F', '2010-06-26', 'X', 'SA', 'URU', 'ZB', 'KOR')")
+                                  ProgramDriver.ClickShortcut(f.menBar, 0, 0)
+                              End Sub)
         GroupMenu(d, 1)
         d.Answer(DialogResult.Yes, texts)
         d.Answer(DialogResult.No, texts)
@@ -308,6 +312,7 @@ Public Class MenuTests
         Assert.Equal(0L, Count("tblGroups WHERE fldGroupID = 'A' AND NOT fldPoints = -1"))
         Assert.Equal(0L, Count("tblToss"))
         Assert.Equal("1:0:0", StartJobsTests.Sql("SELECT fldTeam1Tipp || ':' || fldTeam2Tipp || ':' || fldPoints FROM tblTipp"))
+        Assert.Equal("URU", StartJobsTests.Sql("SELECT fldTeam1ID FROM tblGames WHERE fldYearID = 'WC2010'"))
     End Sub
 
     <Fact>

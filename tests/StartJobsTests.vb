@@ -58,6 +58,17 @@ Public Class StartJobsTests
         Assert.Equal(-1, CInt(Sql("SELECT fldTeam1Goals FROM tblGames WHERE fldGameID = 1")))
         Assert.Equal("Allianz Arena", Sql("SELECT fldGameStadium FROM tblGames WHERE fldGameID = 1"))
         Assert.Equal("GER", Sql("SELECT fldTeam1ID FROM tblGames WHERE fldGameID = 1"))
+        ' A cup file whose first match cannot be stored keeps the cup's matches.
+        Sql("UPDATE tblConfigs SET fldVersion = ?", "1.0.0.0")
+        Dim conf As String = Path.Combine(ProgramDriver.Folder, "WC2006-Conf.Ccfg")
+        Dim original As String = File.ReadAllText(conf)
+        File.WriteAllText(conf, New Text.RegularExpressions.Regex("<fldGameStadium>[^<]*</fldGameStadium>").Replace(original, "", 1))
+        Try
+            StartAndClose(texts)
+        Finally
+            File.WriteAllText(conf, original)
+        End Try
+        Assert.Equal(64L, Sql("SELECT COUNT(*) FROM tblGames"))
     End Sub
 
     <Fact>

@@ -7,9 +7,12 @@ Namespace System.Data.SqlServerCe
         Implements IDisposable
 
         Friend Sqlite As SqliteDataAdapter
+        'Callers give it their transaction, which SQLite applies to every command of the connection
+        Public ReadOnly Property SelectCommand As SqlCeCommand
 
         Public Sub New(ByVal selectCommandText As String, ByVal connection As SqlCeConnection)
             Dim markers As Integer
+            SelectCommand = New SqlCeCommand(selectCommandText, connection)
             Sqlite = New SqliteDataAdapter(New SqliteCommand(SqlCeCommand.ToSqlite(selectCommandText, markers), connection.Sqlite, connection.Transaction))
         End Sub
 
