@@ -241,9 +241,10 @@ Public Class cls_Database
 
             Return True
 
-        Catch sqlExc As SqlCeException
+        Catch sqlExc As Exception
             MessageBox.Show(sqlExc.Message)
-            conDatabase.Close()
+            ' The engine can fail before a connection was made.
+            If Not conDatabase Is Nothing Then conDatabase.Close()
             ' The partly built file is deleted so the next start attempts creation again, instead
             ' of finding a file and only connecting to it.
             System.IO.File.Delete(sAppPath & "\dbmySoccer.sdf")
@@ -264,6 +265,7 @@ Public Class cls_Database
 
             Catch sqlExc As SqlCeException
                 ' Only SqlCeException is turned into False; other exceptions reach the caller.
+                MessageBox.Show(sqlExc.Message)
                 Return False
             End Try
         ElseIf boolStatus = False Then
@@ -292,8 +294,8 @@ Public Class cls_Database
 
         'Now fill data from the Conf File
         Dim ds As New DataSet
-        ' A missing or malformed file throws here. Nothing in this method catches it, and
-        ' createDatabase only catches SqlCeException, so the error leaves the constructor.
+        ' A missing or malformed file throws here. Nothing in this method catches it; createDatabase
+        ' shows it and deletes the partly built database.
         ds.ReadXml(ConfFile)
 
         'Fill all Cups from the File

@@ -60,6 +60,8 @@ Module modMain
         MenuSound = New SoundPlayer
         sAppPath = AppPath()
         clsDBase = New cls_Database
+        ' A database that could not be created or opened has shown its error: the program ends.
+        If clsDBase.conDatabase Is Nothing OrElse clsDBase.conDatabase.State <> ConnectionState.Open Then Exit Sub
 
         ' Ermitteln der derzeitigen Version
 

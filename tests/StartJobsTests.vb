@@ -72,6 +72,25 @@ Public Class StartJobsTests
     End Sub
 
     <Fact>
+    Public Sub AFirstStartWithoutTheCupFileShowsWhyAndLeavesNoDatabase()
+        ProgramDriver.RemoveDatabase()
+        Dim conf As String = Path.Combine(ProgramDriver.Folder, "WC2006-Conf.Ccfg")
+        File.Move(conf, conf & ".away")
+        Dim texts As New List(Of String)
+        Try
+            Dim d As New ProgramDriver()
+            d.Answer(DialogResult.OK, texts)
+            If modMain.clsDBase IsNot Nothing Then modMain.clsDBase.conDatabase.Close()
+            ' The script starts at once: the message comes before the main screen.
+            d.Run(AddressOf modMain.main)
+        Finally
+            File.Move(conf & ".away", conf)
+        End Try
+        Assert.Contains("WC2006-Conf.Ccfg", texts(0))
+        Assert.False(File.Exists(Path.Combine(ProgramDriver.Folder, "dbmySoccer.sdf")))
+    End Sub
+
+    <Fact>
     Public Sub MoreThanTenResultsStopAnUnlicensedStart()
         FirstStart()
         Sql("UPDATE tblGames SET fldTeam1Goals = 1, fldTeam2Goals = 0 WHERE fldGameID <= 11")

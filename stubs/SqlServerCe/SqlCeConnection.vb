@@ -24,6 +24,12 @@ Namespace System.Data.SqlServerCe
             End Try
         End Sub
 
+        Public ReadOnly Property State As ConnectionState
+            Get
+                Return If(Sqlite Is Nothing, ConnectionState.Closed, ConnectionState.Open)
+            End Get
+        End Property
+
         Public Sub Close()
             If Sqlite Is Nothing Then Exit Sub
             Sqlite.Close()
