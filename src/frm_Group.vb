@@ -150,6 +150,8 @@ Public Class frm_Group
                 limgFlags.Images.Add(GetFlag(l_rdw.Item("fldTeamID").ToString))
                 l_Teams.Add(l_rdw.Item("fldTeamID"))
             End While
+            l_rdw.Close()
+            l_rdw.Dispose()
         Else
             l_str = "SELECT * FROM tblGroups INNER JOIN tblTeams ON tblGroups.fldTeamID = tblTeams.fldTeamID AND tblTeams.fldLangID = '" & LanguageID & "'"
             l_str = l_str & " WHERE tblGroups.fldYearID = '" & wkCurrCup & "'"

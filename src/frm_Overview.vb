@@ -133,6 +133,7 @@ Partial Public Class frm_Overview
         wkCmd.CommandText = wkSQLStr
 
         wklngCompLastRound = wkCmd.ExecuteScalar
+        wkCmd.Dispose()
 
 
         ' Maximum is set before Value so that a played count above the designer's Maximum of 10 is

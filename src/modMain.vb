@@ -122,6 +122,9 @@ Module modMain
 
         Dim r2 As Rectangle = New Rectangle(0, 0, bmp.Width, bmp.Height)
         gr.DrawImage(bmp, r2, 0, 0, bmp.Width, bmp.Height, GraphicsUnit.Pixel, imageAttributes)
+        imageAttributes.Dispose()
+        backBrush.Dispose()
+        gr.Dispose()
 
         Return bmTrans
     End Function
@@ -235,8 +238,10 @@ Module modMain
             wkResult = wkResult & vbCrLf & myReader("fldCity") & " - "
             ' The format "g" gives the short date and time of the current culture.
             wkResult = wkResult & Format(CType(myReader("fldGameDate"), Date).ToLocalTime(), "g")
+            myReader.Close()
             Return wkResult
         End While
+        myReader.Close()
     End Function
 
 
