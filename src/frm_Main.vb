@@ -178,6 +178,12 @@ Public Class frm_Main
         pnlSetupOut.Visible = False
         Cursor.Current = Cursors.Default
 
+        Dim dsGames As New DataSet
+        ' The file must exist beside the application and hold tblGames and tblTeamConfig. ReadXml
+        ' runs outside any Try, so a missing file ends this method with an exception, before the
+        ' transaction below and before any game is deleted.
+        dsGames.ReadXml(sAppPath & "\" & "WC2006-Conf.Ccfg")
+
         'Gruppenspiele raus
         Dim strSQL As String = "DELETE FROM tblGames WHERE fldYearID = '" & _
                                 SqlText(wkCurrCup) & "'"
@@ -190,11 +196,6 @@ Public Class frm_Main
         cmd.ExecuteNonQuery()
 
         'Neue Gruppenspiele rein
-        Dim dsGames As New DataSet
-        ' The file must exist beside the application and hold tblGames and tblTeamConfig. ReadXml
-        ' runs outside any Try, so a missing file ends this method with an exception.
-        dsGames.ReadXml(sAppPath & "\" & "WC2006-Conf.Ccfg")
-
         strSQL = "SELECT * FROM tblGames"
         Dim da As New SqlCeDataAdapter(strSQL, clsDBase.conDatabase)
         da.SelectCommand.Transaction = trans
