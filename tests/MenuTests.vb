@@ -146,7 +146,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub ChangedSettingsRescoreTheTipsAndEqualPointsAreRefused()
-        Dim texts As New List(Of String), points As New List(Of Object)
+        Dim texts As New List(Of String), points As Object = Nothing
         Dim score As String = ""
         Dim d As ProgramDriver = NewCup({1, 2, 1}, {2, 1, 1})
         MainMenu(d, 3)
@@ -175,7 +175,7 @@ Public Class MenuTests
                                   ProgramDriver.Press(f.cmdMenu)
                               End Sub)
         d.Answer(DialogResult.OK, texts)
-        d.OnForm(Of frm_Tipp)(Sub(f) points.Add(StartJobsTests.Sql("SELECT group_concat(fldPoints) FROM (SELECT fldPoints FROM tblTipp ORDER BY fldGameID)")))
+        d.OnForm(Of frm_Tipp)(Sub(f) points = StartJobsTests.Sql("SELECT group_concat(fldPoints) FROM (SELECT fldPoints FROM tblTipp ORDER BY fldGameID)"))
         ' A new name, and exact-score points equal to the old tendency points; the name goes back
         ' to the device's owner.
         d.OnForm(Of frm_Tipp)(Sub(f)
@@ -193,7 +193,7 @@ Public Class MenuTests
         d.Wait(Function() ProgramDriver.Open(Of frm_Tipp)() Is Nothing, Sub() ProgramDriver.Press(frmMain.cmdExit))
         d.RunProgram()
         Assert.Equal({clsLang.getMessage("msgErr_PointsNotEqual"), clsLang.getMessage("msgInf_SettingsSaved"), clsLang.getMessage("msgInf_SettingsSaved")}, texts.ToArray())
-        Assert.Equal("4,2", points(0))
+        Assert.Equal("4,2", points)
         Assert.Equal(Environment.UserName & ":2," & Environment.UserName & ":1", StartJobsTests.Sql("SELECT group_concat(fldName || ':' || fldPoints) FROM (SELECT fldName, fldPoints FROM tblTipp ORDER BY fldGameID)"))
         Assert.Equal("2/3", score)
     End Sub
