@@ -17,7 +17,7 @@ Public Class frm_Finals
     End Sub
 
 #Region "Form Load"
-    Private Sub frm_Group_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_Finals_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Init Objects
         ladvFinals.Visible = False
@@ -119,12 +119,12 @@ Public Class frm_Finals
 
     End Sub
 
-    Private Sub ButtonEx1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBack.Click
+    Private Sub cmdBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBack.Click
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
 
     End Sub
-    Private Sub AdvancedList2_CellClick(ByVal sender As Object, ByVal e As Resco.Controls.CellEventArgs) Handles ladvFinals.CellClick
+    Private Sub ladvFinals_CellClick(ByVal sender As Object, ByVal e As Resco.Controls.CellEventArgs) Handles ladvFinals.CellClick
 
         e.DataRow.Selected = True
         Cursor.Current = Cursors.WaitCursor

@@ -266,13 +266,13 @@ Public Class frm_Group
         ladvGroupGames.Visible = True
     End Sub
 
-    Private Sub ButtonEx1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBack.Click
+    Private Sub cmdBack_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBack.Click
 
         DialogResult = DialogResult.OK
     End Sub
 
     Private Sub ladvGroupGames_CellClick(ByVal sender As Object, ByVal e As Resco.Controls.CellEventArgs) Handles ladvGroupGames.CellClick
-        Dim l_frmBet As frm_Game
+        Dim l_frmGame As frm_Game
         Dim l_fsSetup As clsFullScreen
         ' A Tag of 1 means the menu is open and -1 means it is closed. Any click outside the menu
         ' closes it first.
@@ -287,14 +287,14 @@ Public Class frm_Group
         e.DataRow.Selected = True
         Cursor.Current = Cursors.WaitCursor
 
-        l_frmBet = New frm_Game(CStr(e.DataRow.Item(8)))
-        l_fsSetup = New clsFullScreen(l_frmBet)
+        l_frmGame = New frm_Game(CStr(e.DataRow.Item(8)))
+        l_fsSetup = New clsFullScreen(l_frmGame)
         ' After a result is saved, both this screen and the main screen's cup data are reloaded.
-        If l_frmBet.ShowDialog() = DialogResult.OK Then
+        If l_frmGame.ShowDialog() = DialogResult.OK Then
             LoadData()
             frmMain.LoadCup()
         End If
-        l_frmBet.Dispose()
+        l_frmGame.Dispose()
 
     End Sub
 
@@ -372,15 +372,15 @@ Public Class frm_Group
                 Select Case e.RowIndex
                     Case 0
                         Cursor.Current = Cursors.WaitCursor
-                        Dim l_frmBet As frm_Lots
+                        Dim l_frmLots As frm_Lots
                         If Me.Group = "OV" Then
                             ' In overview mode the lots form is given "All" rather than "OV".
-                            l_frmBet = New frm_Lots("All")
+                            l_frmLots = New frm_Lots("All")
                         Else
-                            l_frmBet = New frm_Lots(Me.Group)
+                            l_frmLots = New frm_Lots(Me.Group)
                         End If
-                        Dim l_fsSetup As clsFullScreen = New clsFullScreen(l_frmBet)
-                        If l_frmBet.ShowDialog() = DialogResult.OK Then
+                        Dim l_fsSetup As clsFullScreen = New clsFullScreen(l_frmLots)
+                        If l_frmLots.ShowDialog() = DialogResult.OK Then
                             LoadData()
                         End If
 

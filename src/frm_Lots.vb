@@ -8,7 +8,7 @@ Public Class frm_Lots
         ShowType = Type
     End Sub
 
-    Private Sub frm_Game_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_Lots_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Application.DoEvents()
 
         LoadScreen()

@@ -37,25 +37,25 @@ Public Class frm_Main
     Private Sub frm_Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         menBar.Groups.Clear()
 
-        Dim CcfgReg As ArrayList = fileSearch("*.Rcfg")
+        Dim RcfgReg As ArrayList = fileSearch("*.Rcfg")
         Dim cfidx As Integer
         Dim wkRepair As Boolean = False
         Dim cmd As SqlCeCommand
         Dim rdr As SqlCeDataReader
         Dim sSQL As String
 
-        If CcfgReg.Count > 0 Then
+        If RcfgReg.Count > 0 Then
             pnlSetupOut.Visible = True
-            For cfidx = 0 To CcfgReg.Count - 1
+            For cfidx = 0 To RcfgReg.Count - 1
                 ' When FillData returns True, the file is copied to .bak, replacing any earlier
                 ' backup, and then deleted, so it is not processed again on the next start.
-                If clsDBase.FillData(sAppPath & "\" & CcfgReg.Item(cfidx).ToString) Then
+                If clsDBase.FillData(sAppPath & "\" & RcfgReg.Item(cfidx).ToString) Then
                     'beim einlesen ist ein Fehler aufgetreten
                     'eventuelle Repair-Operationen müssen durchgeführt werden 
-                    File.Copy(sAppPath & "\" & CcfgReg.Item(cfidx).ToString, sAppPath & "\" & CcfgReg.Item(cfidx).ToString & ".bak", True)
+                    File.Copy(sAppPath & "\" & RcfgReg.Item(cfidx).ToString, sAppPath & "\" & RcfgReg.Item(cfidx).ToString & ".bak", True)
                     ' The delete must follow the copy so the file's content survives in the
                     ' backup.
-                    File.Delete(sAppPath & "\" & CcfgReg.Item(cfidx).ToString)
+                    File.Delete(sAppPath & "\" & RcfgReg.Item(cfidx).ToString)
 
                     Try
                         'fldShortCutTag != 0 z.Übersetzung heraussuchea   

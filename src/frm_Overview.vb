@@ -14,7 +14,7 @@ Partial Public Class frm_Overview
 
     End Sub
 
-    Private Sub frm_Game_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_Overview_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Application.DoEvents()
 
         LoadScreen()

@@ -20,7 +20,7 @@ Partial Public Class frm_Tipp
 
 #Region "EVENT - PROCEDURES =============================================================================================="
 
-    Private Sub frm_Group_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_Tipp_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.ladvFinals.Visible = False
         Me.lblHeader.ForeColor = Color.Snow
 
@@ -51,7 +51,7 @@ Partial Public Class frm_Tipp
     ''' A first press of Back only closes the settings panel. A press with no panel open closes the
     ''' form with OK.
     ''' </summary>
-    Private Sub ButtonEx1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBack.Click
+    Private Sub cmdBack_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBack.Click
         If pnlSettings.Visible Then
             pnlSettings.Visible = False
             ladvFinals.Visible = False
@@ -61,7 +61,7 @@ Partial Public Class frm_Tipp
         Me.DialogResult = DialogResult.OK
     End Sub
 
-    Private Sub AdvancedList2_CellClick(ByVal sender As Object, ByVal e As Resco.Controls.CellEventArgs) Handles ladvFinals.CellClick
+    Private Sub ladvFinals_CellClick(ByVal sender As Object, ByVal e As Resco.Controls.CellEventArgs) Handles ladvFinals.CellClick
         ' Heading rows are built with template 1 and cannot be edited.
         If e.DataRow.CurrentTemplateIndex = 1 Then Exit Sub
         rowIndex = e.RowIndex

@@ -10,7 +10,7 @@ Public Class frm_Update
 #End Region
 
 #Region "Form"
-    Private Sub frm_Info_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_Update_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         cmdExit.Image = frmMain.limg16.Images(1)
         cmdExit.ImageAlign = OpenNETCF.Drawing.ContentAlignment.MiddleRight
         cmdMenu.Image = frmMain.limg16.Images(2)
