@@ -172,18 +172,18 @@ Public Class cls_Matches
     Dim cmdGroups As SqlServerCe.SqlCeCommand
 
     Dim drGames As SqlServerCe.SqlCeDataReader
-    Dim iAbs As Integer
-    Dim iGrpCount As Integer
-    Dim iDRank As Integer
-    Dim iGroupCnt As Integer = 0
+    Dim iGoalsShot As Integer
+    Dim iGroupGames As Integer
+    Dim iPlayedGames As Integer
+    Dim iTeamCount As Integer = 0
     Dim bIsDoneAll As Boolean
 
-    Dim iR1 As Integer
-    Dim iR2 As Integer
-    Dim iR3 As Integer
-    Dim iR4 As Integer
-    Dim iR5 As Integer
-    Dim iR6 As Integer
+    Dim iGameCount As Integer
+    Dim iGroupPoints As Integer
+    Dim iWon As Integer
+    Dim iLost As Integer
+    Dim iDrawn As Integer
+    Dim iGoalsGot As Integer
     Dim iRank As Integer
 
     Dim iPoints As Integer
@@ -211,19 +211,19 @@ Public Class cls_Matches
     cmdRead = New SqlServerCe.SqlCeCommand(ssql, clsDBase.conDatabase)
     dr = cmdRead.ExecuteReader()
 
-    ' iGroupCnt counts the team rows of the group and feeds the round-robin count below.
-    iGroupCnt = 0
+    ' iTeamCount counts the team rows of the group and feeds the round-robin count below.
+    iTeamCount = 0
     While dr.Read
       ' The counters start at -1 and switch to 0 only on the first played game. A team without a
       ' result therefore stores -1 in every column of tblGroups, which the fldGameCount tests
       ' below rely on.
-      iR1 = -1
-      iR2 = -1
-      iR3 = -1
-      iR5 = -1
-      iR4 = -1
-      iAbs = -1
-      iR6 = -1
+      iGameCount = -1
+      iGroupPoints = -1
+      iWon = -1
+      iDrawn = -1
+      iLost = -1
+      iGoalsShot = -1
+      iGoalsGot = -1
       'Spiele auslesen um die Anzahl der gespielten Spiele festzustellen
       ssql = "SELECT * FROM tblGames WHERE fldGameType = '" & sGameType
       ssql = ssql & "' AND fldYearID = '" & wkCurrCup
@@ -238,45 +238,45 @@ Public Class cls_Matches
         ' draw 1 and a loss 0. Goals are taken from this team's side of the game, whether it is
         ' listed as team 1 or team 2.
         If Not drGames("fldTeam1Goals") = -1 Or Not drGames("fldTeam2Goals") = -1 Then
-          If iR1 = -1 Then iR1 = 0         'GameCount
-          If iR2 = -1 Then iR2 = 0         'Points
-          If iR3 = -1 Then iR3 = 0         'Won
-          If iR4 = -1 Then iR4 = 0         'Lost
-          If iR5 = -1 Then iR5 = 0         'Drawn
-          If iAbs = -1 Then iAbs = 0       'Goals Shot
-          If iR6 = -1 Then iR6 = 0         'Goals Got
-          iR1 += 1                         'Game Count
+          If iGameCount = -1 Then iGameCount = 0
+          If iGroupPoints = -1 Then iGroupPoints = 0
+          If iWon = -1 Then iWon = 0
+          If iLost = -1 Then iLost = 0
+          If iDrawn = -1 Then iDrawn = 0
+          If iGoalsShot = -1 Then iGoalsShot = 0
+          If iGoalsGot = -1 Then iGoalsGot = 0
+          iGameCount += 1
           If drGames("fldTeam1Type") = dr("fldGroupNumber") Then
             If drGames("fldTeam1Goals") = drGames("fldTeam2Goals") Then
-              iR2 += 1
-              iR5 += 1
-              iAbs += drGames("fldTeam1Goals")
-              iR6 += drGames("fldTeam2Goals")
+              iGroupPoints += 1
+              iDrawn += 1
+              iGoalsShot += drGames("fldTeam1Goals")
+              iGoalsGot += drGames("fldTeam2Goals")
             ElseIf drGames("fldTeam1Goals") > drGames("fldTeam2Goals") Then
-              iR2 += 3
-              iR3 += 1
-              iAbs += drGames("fldTeam1Goals")
-              iR6 += drGames("fldTeam2Goals")
+              iGroupPoints += 3
+              iWon += 1
+              iGoalsShot += drGames("fldTeam1Goals")
+              iGoalsGot += drGames("fldTeam2Goals")
             Else
-              iR4 += 1
-              iAbs += drGames("fldTeam1Goals")
-              iR6 += drGames("fldTeam2Goals")
+              iLost += 1
+              iGoalsShot += drGames("fldTeam1Goals")
+              iGoalsGot += drGames("fldTeam2Goals")
             End If
           Else
             If drGames("fldTeam2Goals") = drGames("fldTeam1Goals") Then
-              iR2 += 1
-              iR5 += 1
-              iAbs += drGames("fldTeam2Goals")
-              iR6 += drGames("fldTeam1Goals")
+              iGroupPoints += 1
+              iDrawn += 1
+              iGoalsShot += drGames("fldTeam2Goals")
+              iGoalsGot += drGames("fldTeam1Goals")
             ElseIf drGames("fldTeam2Goals") > drGames("fldTeam1Goals") Then
-              iR2 += 3
-              iR3 += 1
-              iAbs += drGames("fldTeam2Goals")
-              iR6 += drGames("fldTeam1Goals")
+              iGroupPoints += 3
+              iWon += 1
+              iGoalsShot += drGames("fldTeam2Goals")
+              iGoalsGot += drGames("fldTeam1Goals")
             Else
-              iR4 += 1
-              iAbs += drGames("fldTeam2Goals")
-              iR6 += drGames("fldTeam1Goals")
+              iLost += 1
+              iGoalsShot += drGames("fldTeam2Goals")
+              iGoalsGot += drGames("fldTeam1Goals")
             End If
           End If
         End If
@@ -286,20 +286,20 @@ Public Class cls_Matches
       drGames.Dispose()
 
       ssql = "UPDATE tblGroups SET "
-      ssql = ssql & "fldGameCount = " & iR1
-      ssql = ssql & ", fldPoints = " & iR2
-      ssql = ssql & ", fldWon = " & iR3
-      ssql = ssql & ", fldDrawn = " & iR5
-      ssql = ssql & ", fldLost = " & iR4
-      ssql = ssql & ", fldGoalsShot = " & iAbs
-      ssql = ssql & ", fldGoalsGot = " & iR6
+      ssql = ssql & "fldGameCount = " & iGameCount
+      ssql = ssql & ", fldPoints = " & iGroupPoints
+      ssql = ssql & ", fldWon = " & iWon
+      ssql = ssql & ", fldDrawn = " & iDrawn
+      ssql = ssql & ", fldLost = " & iLost
+      ssql = ssql & ", fldGoalsShot = " & iGoalsShot
+      ssql = ssql & ", fldGoalsGot = " & iGoalsGot
       ssql = ssql & " WHERE fldYearID = '" & wkCurrCup
       ssql = ssql & "' AND fldGroupNumber = '" & dr("fldGroupNumber") & "'"
       cmdIns = New SqlServerCe.SqlCeCommand(ssql, clsDBase.conDatabase)
       cmdIns.ExecuteNonQuery()
 
 
-      iGroupCnt = iGroupCnt + 1
+      iTeamCount = iTeamCount + 1
 
     End While
     dr.Close()
@@ -353,14 +353,14 @@ Public Class cls_Matches
     ssql = "SELECT COUNT(*) FROM tblGames WHERE fldGameType = '"
     ssql = ssql & sGameType & "' AND fldYearID = '" & wkCurrCup & "' AND NOT fldTeam1Goals = -1"
     cmdRead = New SqlServerCe.SqlCeCommand(ssql, clsDBase.conDatabase)
-    ' iGrpCount ends as the number of round-robin games among the group's teams, (n-1) + (n-2) +
+    ' iGroupGames ends as the number of round-robin games among the group's teams, (n-1) + (n-2) +
     ' ... + 1. For example, 4 teams give 3 + 2 + 1 = 6. It starts from its default of 0 and
     ' expects at least one team row for the group.
-    iGroupCnt = iGroupCnt - 1
-    While Not iGroupCnt = 0
+    iTeamCount = iTeamCount - 1
+    While Not iTeamCount = 0
 
-      iGrpCount = iGrpCount + iGroupCnt
-      iGroupCnt = iGroupCnt - 1
+      iGroupGames = iGroupGames + iTeamCount
+      iTeamCount = iTeamCount - 1
 
     End While
 
@@ -368,8 +368,8 @@ Public Class cls_Matches
     ' count. Played games are those of the group's own type (e.g. "FGroup", not the final "Fin")
     ' whose fldTeam1Goals is not -1. Both the coin toss and the filling of the round of sixteen
     ' wait for this.
-    iDRank = cmdRead.ExecuteScalar
-    If iDRank = iGrpCount Then
+    iPlayedGames = cmdRead.ExecuteScalar
+    If iPlayedGames = iGroupGames Then
       bIsDoneAll = True
     Else
       bIsDoneAll = False
@@ -378,7 +378,7 @@ Public Class cls_Matches
     'Rangierung checken
     'Rangierung der Beteiligter feststellen
 
-    If iDRank > 1 Then
+    If iPlayedGames > 1 Then
       '1. Platz ist von mehr als einer Gruppe belegt. Daher gilt die direkte Wertung, 
       '             Direkter Vergleich paarweise!!!
       'Check RCount first
