@@ -1190,7 +1190,6 @@ Public Class cls_Matches
 
     Dim dr1 As DataRow
     Dim dr2 As DataRow
-    Dim k As Integer
     Dim tblDirRank As DataTable
     Dim x As Integer
     Dim q As Integer
@@ -1206,21 +1205,21 @@ Public Class cls_Matches
 
     c2 = tblDirRank.Columns.Add
     c2.ColumnName = "fldGShot"
-    ' k is read only for its type, so fldGShot, fldGGot and fldDirDiff become Integer columns.
+    ' fldGShot, fldGGot and fldDirDiff are Integer columns.
     ' fldTeamID, fldDirRank and fldPoints are added by name only and take the DataTable default
     ' String type, so a sort on fldPoints DESC is textual and agrees with numeric order only while
     ' every value is a single digit.
-    c2.DataType = k.GetType
+    c2.DataType = GetType(Integer)
     c2 = Nothing
 
     c3 = tblDirRank.Columns.Add
     c3.ColumnName = "fldGGot"
-    c3.DataType = k.GetType
+    c3.DataType = GetType(Integer)
     c3 = Nothing
 
     c5 = tblDirRank.Columns.Add
     c5.ColumnName = "fldDirDiff"
-    c5.DataType = k.GetType
+    c5.DataType = GetType(Integer)
     c5 = Nothing
 
     While dr.Read
@@ -1290,7 +1289,6 @@ Public Class cls_Matches
     dr = cmdRead.ExecuteReader()
 
     Dim dr1 As DataRow
-    Dim k As Integer
     Dim tblDirRank As DataTable
     Dim x As Integer
     Dim q As Integer
@@ -1305,17 +1303,17 @@ Public Class cls_Matches
 
     c3 = tblDirRank.Columns.Add
     c3.ColumnName = "fldGShot"
-    c3.DataType = k.GetType
+    c3.DataType = GetType(Integer)
     c3 = Nothing
 
     c2 = tblDirRank.Columns.Add
     c2.ColumnName = "fldGGot"
-    c2.DataType = k.GetType
+    c2.DataType = GetType(Integer)
     c2 = Nothing
 
     c1 = tblDirRank.Columns.Add
     c1.ColumnName = "fldDiff"
-    c1.DataType = k.GetType
+    c1.DataType = GetType(Integer)
     c1 = Nothing
 
     While dr.Read
