@@ -32,7 +32,6 @@ Public Class cls_Database
     ReadOnly Property NewGUID()
         Get
             'Creates a new GUID
-            Dim sTest As New OpenNETCF.GuidEx
             Return OpenNETCF.GuidEx.NewGuid.ToString
         End Get
     End Property
@@ -543,18 +542,17 @@ Public Class cls_Database
             'This team was eliminated or isn't in the current group, 
             'so get the round in which it was eliminated or the group 
             'defaults from IN Version or as it is named
-            Dim clsLan As cls_LanguageText = clsLang
             ' TeamID must have at least one character, or Substring throws. The first character
             ' picks the label: "S" is winner, "Z" is runner-up, anything else is loser. The rest
             ' becomes suff.
-            Dim pref As String = TeamID.ToString.Substring(0, 1)
-            Dim suff As String = TeamID.ToString.Substring(1, (TeamID.ToString.Length - 1))
+            Dim pref As String = TeamID.Substring(0, 1)
+            Dim suff As String = TeamID.Substring(1, (TeamID.Length - 1))
             If pref = "S" Then
-                GetRegisterTeamName = clsLan.getMessage("lbl_Winner") & " "
+                GetRegisterTeamName = clsLang.getMessage("lbl_Winner") & " "
             ElseIf pref = "Z" Then
-                GetRegisterTeamName = clsLan.getMessage("lbl_RunnerUp") & " "
+                GetRegisterTeamName = clsLang.getMessage("lbl_RunnerUp") & " "
             Else
-                GetRegisterTeamName = clsLan.getMessage("lbl_Looser") & " "
+                GetRegisterTeamName = clsLang.getMessage("lbl_Looser") & " "
             End If
 
             Try
@@ -563,21 +561,20 @@ Public Class cls_Database
                 ' "S0" gets no match text, because CInt("0") is False.
                 If CInt(suff) Then
                     If Not ShortName Then
-                        GetRegisterTeamName = GetRegisterTeamName & clsLan.getMessage("lbl_Match") & " " & suff
+                        GetRegisterTeamName = GetRegisterTeamName & clsLang.getMessage("lbl_Match") & " " & suff
                     Else
-                        GetRegisterTeamName = GetRegisterTeamName & clsLan.getMessage("lbl_MatchShort") & " " & suff
+                        GetRegisterTeamName = GetRegisterTeamName & clsLang.getMessage("lbl_MatchShort") & " " & suff
                     End If
                 End If
             Catch e As Exception
                 ' this is a group letter
                 If Not ShortName Then
-                    GetRegisterTeamName = GetRegisterTeamName & clsLan.getMessage("lbl_Group") & " " & suff
+                    GetRegisterTeamName = GetRegisterTeamName & clsLang.getMessage("lbl_Group") & " " & suff
                 Else
-                    GetRegisterTeamName = GetRegisterTeamName & clsLan.getMessage("lbl_GroupShort") & " " & suff
+                    GetRegisterTeamName = GetRegisterTeamName & clsLang.getMessage("lbl_GroupShort") & " " & suff
                 End If
             End Try
 
-            clsLan = Nothing
         End If
     End Function
 

@@ -27,8 +27,7 @@ Public Class cls_LanguageText
 
     Public Function getMessage(ByVal TextID As String) As String
         If boolError Then Return "***ERR LANG***"
-        Dim dt As New System.Data.DataTable
-        dt = dsetData.Tables(0)
+        Dim dt As System.Data.DataTable = dsetData.Tables(0)
         Try
             ' Each text is a column of the first row, named by its key; an unknown key or an empty
             ' table throws and yields the position marker.

@@ -1693,7 +1693,7 @@ Public Class cls_Matches
 
           ssql = "UPDATE tblCupInfo SET fldCupThird = '"
           ' Single quotes in the name are doubled so it can sit inside the SQL string literal.
-          ssql = ssql & GetTeamName(WinnerID, False).ToString.Replace("'", "''")
+          ssql = ssql & GetTeamName(WinnerID, False).Replace("'", "''")
           ssql = ssql & "' WHERE fldCupID = '" & dr("fldCupID")
           ssql = ssql & "' AND fldLangID = '" & dr("fldLangID") & "'"
           cmdIns = New SqlServerCe.SqlCeCommand(ssql, clsDBase.conDatabase)
@@ -1722,9 +1722,9 @@ Public Class cls_Matches
           End If
 
           ssql = "UPDATE tblCupInfo SET fldCupWinner = '"
-          ssql = ssql & GetTeamName(WinnerID, False).ToString.Replace("'", "''")
+          ssql = ssql & GetTeamName(WinnerID, False).Replace("'", "''")
           ssql = ssql & "', fldCupSecond = '"
-          ssql = ssql & GetTeamName(LooserID, False).ToString.Replace("'", "''")
+          ssql = ssql & GetTeamName(LooserID, False).Replace("'", "''")
           ssql = ssql & "' WHERE fldCupID = '" & dr("fldCupID")
           ssql = ssql & "' AND fldLangID = '" & dr("fldLangID") & "'"
           cmdIns = New SqlServerCe.SqlCeCommand(ssql, clsDBase.conDatabase)

@@ -136,7 +136,7 @@ Module modMain
         Dim sql As String
         sql = "SELECT fldName FROM tblTippSettings WHERE fldYearID = @YearID"
         myCommand = New SqlCeCommand(sql, clsDBase.conDatabase)
-        myCommand.Parameters.Add(New SqlCeParameter("@YearID", If(wkCurrCup, "")))
+        myCommand.Parameters.Add(New SqlCeParameter("@YearID", wkCurrCup))
 
         ' No tipping player for the current cup yields the sentinel "NOTIPPPLAYER" rather than
         ' Nothing.
@@ -155,7 +155,7 @@ Module modMain
         sql = "SELECT fldTeamName FROM tblTeams WHERE fldTeamID = @TeamID AND fldLangID = '"
         sql = sql & LanguageID & "'"
         myCommand = New SqlCeCommand(sql, clsDBase.conDatabase)
-        myCommand.Parameters.Add(New SqlCeParameter("@TeamID", If(TeamID, "")))
+        myCommand.Parameters.Add(New SqlCeParameter("@TeamID", TeamID))
 
         If Not myCommand.ExecuteScalar() Is Nothing Then
             Return myCommand.ExecuteScalar().ToString
@@ -163,8 +163,8 @@ Module modMain
             ' Unknown IDs are placeholders. The first character "S" means the lbl_Winner text, "Z"
             ' means lbl_RunnerUp and anything else means lbl_Looser. TeamID needs at least one
             ' character.
-            TypeTag = TeamID.ToString.Substring(0, 1)
-            NameTag = TeamID.ToString.Substring(1, TeamID.ToString.Length - 1)
+            TypeTag = TeamID.Substring(0, 1)
+            NameTag = TeamID.Substring(1, TeamID.Length - 1)
             With clsLang
                 Dim sReturn As String
                 If TypeTag = "S" Then
@@ -216,8 +216,6 @@ Module modMain
 
 
         myReader = myCommand.ExecuteReader()
-        Dim wkLanguage As String
-        wkLanguage = LanguageID.ToUpper
         ' Only the first matching game is used. With no match the function returns Nothing.
         While myReader.Read()
 
@@ -253,12 +251,12 @@ Module modMain
         ' Registers and shortcuts for the cup are cleared before the backup is loaded.
         sql = "DELETE FROM tblRegisters WHERE fldCupID = @CupID"
         myCommand = New SqlCeCommand(sql, clsDBase.conDatabase)
-        myCommand.Parameters.Add(New SqlCeParameter("@CupID", If(CupID, "")))
+        myCommand.Parameters.Add(New SqlCeParameter("@CupID", CupID))
         myCommand.ExecuteNonQuery()
 
         sql = "DELETE FROM tblShortCuts WHERE fldCupID = @CupID"
         myCommand = New SqlCeCommand(sql, clsDBase.conDatabase)
-        myCommand.Parameters.Add(New SqlCeParameter("@CupID", If(CupID, "")))
+        myCommand.Parameters.Add(New SqlCeParameter("@CupID", CupID))
         myCommand.ExecuteNonQuery()
 
         ' For WC2006 this loads "<app dir>\WC2006-Lok.Rcfg.bak".
