@@ -51,8 +51,8 @@ Public Class frm_Finals
     Private Sub LoadData()
 
         ' Init Rowtemplate for highlighting
-        Dim rowTemplateHeader As Resco.Controls.RowTemplate = New Resco.Controls.RowTemplate
-        rowTemplateHeader = CType(ladvFinals.Templates(0).Clone, Resco.Controls.RowTemplate)
+        Dim rowTemplateHeader As Resco.Controls.RowTemplate
+        rowTemplateHeader = ladvFinals.Templates(0).Clone
         rowTemplateHeader.BackColor = Color.Green
         rowTemplateHeader.ForeColor = Color.Snow
         ladvFinals.Templates.Add(rowTemplateHeader)

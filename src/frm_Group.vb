@@ -27,7 +27,6 @@ Public Class frm_Group
 
         DirectCast(advL_MenuSys.Templates.Item(0).CellTemplates.Item(0), Resco.Controls.ImageCell).ImageList = frmMain.limg24
 
-        GroupHead = New Resco.Controls.RowTemplate
         ' The header template is a clone of the team row template, so its eight cells line up with
         ' the standings columns. It is inserted at index 2 because HeaderRow refers to it by that
         ' index, and index 1 is the group caption row.
@@ -58,7 +57,6 @@ Public Class frm_Group
             ' replaced by the group ID.
             ladvGroupOverview.HeaderRow = New Resco.Controls.HeaderRow(2, clsLang.getMessage("lbl_HeaderGroup").Replace("XXX", Group).Split("|"c))
 
-            l_rt = New Resco.Controls.RowTemplate
             ' Game rows are built with template 1 as their second index, and that template exists
             ' only after this Add. The OV mode never builds game rows, so it needs no second
             ' template.

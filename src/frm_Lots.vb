@@ -45,9 +45,9 @@ Public Class frm_Lots
         End If
 
         cmd = New System.Data.SqlServerCe.SqlCeCommand(SQLString, clsDBase.conDatabase)
-        cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@YearID", wkCurrCup & ""))
+        cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@YearID", wkCurrCup))
         If Not ShowType = "All" Then
-            cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@GroupID", ShowType & ""))
+            cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@GroupID", ShowType))
         End If
         Dim myDataReader As System.Data.SqlServerCe.SqlCeDataReader = cmd.ExecuteReader()
 
@@ -68,7 +68,7 @@ Public Class frm_Lots
                 ladvCups.DataRows.Add(wkRow)
             End If
             'create rowtemplate
-            Dim wkTmpl As New Resco.Controls.RowTemplate
+            Dim wkTmpl As Resco.Controls.RowTemplate
             ' Cloning rather than sharing template 1 keeps one row's highlighted rank button from
             ' showing on every other row.
             wkTmpl = ladvCups.Templates(1).Clone
@@ -122,7 +122,7 @@ Public Class frm_Lots
                     Sql = Sql & " AND fldTeamID = @TeamID"
                     cmd = New System.Data.SqlServerCe.SqlCeCommand(Sql, clsDBase.conDatabase)
                     cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@Rank", oCell(oRow, ladvCups.Templates(oRow.CurrentTemplateIndex).CellTemplates.IndexOf(oCell))))
-                    cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@YearID", wkCurrCup & ""))
+                    cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@YearID", wkCurrCup))
                     cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@TeamID", oRow(8)))
                     cmd.ExecuteNonQuery()
 
@@ -133,7 +133,7 @@ Public Class frm_Lots
                     Sql = Sql & " AND fldTeamID = @TeamID"
                     cmd = New System.Data.SqlServerCe.SqlCeCommand(Sql, clsDBase.conDatabase)
                     cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@Rank", oCell(oRow, ladvCups.Templates(oRow.CurrentTemplateIndex).CellTemplates.IndexOf(oCell))))
-                    cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@YearID", wkCurrCup & ""))
+                    cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@YearID", wkCurrCup))
                     cmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@TeamID", oRow(8)))
                     cmd.ExecuteNonQuery()
 

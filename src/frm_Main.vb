@@ -511,7 +511,7 @@ Public Class frm_Main
                 'Sichercode Windows Men wegnehmen und zumachen
                 advL_MenuSys.Visible = Not (advL_MenuSys.Visible)
 
-                Select Case CType(e, Resco.Controls.RowEventArgs).RowIndex
+                Select Case e.RowIndex
                     Case 0
                         Cursor.Current = Cursors.WaitCursor
                         Dim frm As New frm_Info()

@@ -36,7 +36,7 @@ Partial Public Class frm_Overview
 
         ' The copy is inserted at index 1, the second template index passed to each Row in
         ' LoadScreen, and differs only in colour.
-        Dim tmplCups As New Resco.Controls.RowTemplate
+        Dim tmplCups As Resco.Controls.RowTemplate
         tmplCups = ladvCups.Templates(0).Clone
         ladvCups.Templates.Insert(1, tmplCups)
 
@@ -55,8 +55,8 @@ Partial Public Class frm_Overview
         wkSQLStr += " AND fldCupID = @CupID"
 
         wkCmd = New SqlCeCommand(wkSQLStr, clsDBase.conDatabase)
-        wkCmd.Parameters.Add(New SqlCeParameter("@LangID", CStr(LanguageID)))
-        wkCmd.Parameters.Add(New SqlCeParameter("@CupID", CStr(wkCurrCup)))
+        wkCmd.Parameters.Add(New SqlCeParameter("@LangID", LanguageID))
+        wkCmd.Parameters.Add(New SqlCeParameter("@CupID", wkCurrCup))
 
         Dim dbRead As SqlCeDataReader
         Dim wkRow As Resco.Controls.Row
@@ -100,7 +100,7 @@ Partial Public Class frm_Overview
         ' The same command is reused for every count query, and those take only @CupID, so @LangID
         ' is dropped.
         wkCmd.Parameters.Clear()
-        wkCmd.Parameters.Add(New SqlCeParameter("@CupID", CStr(wkCurrCup)))
+        wkCmd.Parameters.Add(New SqlCeParameter("@CupID", wkCurrCup))
 
         wkSQLStr = "SELECT COUNT(*) FROM tblGames WHERE fldYearID = "
         wkSQLStr += "@CupID"
@@ -157,7 +157,7 @@ Partial Public Class frm_Overview
     End Sub
 
     Private Sub cmdBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBack.Click
-        MyClass.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
 End Class

@@ -68,7 +68,7 @@ Partial Public Class frm_Tipp
         ' Item(5) holds the tipp as "a : b". The two sides are kept in Tag so Cancel can restore
         ' them.
         Dim wkTippString As String = e.DataRow.Item(5).ToString
-        Dim sep As Char() = New [Char](0) {" "c}
+        Dim sep As Char() = {" "c}
 
         Dim wkTipp() As String = wkTippString.Split(sep)
         lblTeam1Goals.Tag = wkTipp(0)
@@ -151,12 +151,12 @@ Partial Public Class frm_Tipp
         Dim wkTippString As String
         Dim wkResult() As String
         Dim res1, res2 As Integer
-        Dim sep As Char() = New [Char](0) {" "c}
+        Dim sep As Char() = {" "c}
 
         ' A cleared side shows "-", which becomes -1 here and marks that side as not tipped.
         ' Entered digits convert directly, so "12" becomes 12.
-        wkValue1 = CInt(lblTeam1Goals.Text.ToString.Replace("-", "-1"))
-        wkValue2 = CInt(lblTeam2Goals.Text.ToString.Replace("-", "-1"))
+        wkValue1 = CInt(lblTeam1Goals.Text.Replace("-", "-1"))
+        wkValue2 = CInt(lblTeam2Goals.Text.Replace("-", "-1"))
         wkPoints = 0
         ' Points are only given when both sides are tipped and the result is known. Otherwise 0 is
         ' stored.
@@ -208,7 +208,7 @@ Partial Public Class frm_Tipp
         ' The list row is updated in place so the shown tipp and points match what was stored,
         ' with -1 shown again as "-".
         ladvFinals.DataRows(rowIndex).Item(7) = wkPoints
-        ladvFinals.DataRows(rowIndex).Item(5) = lblTeam1Goals.Text.ToString.Replace("-1", "-") & " : " & lblTeam2Goals.Text.ToString.Replace("-1", "-")
+        ladvFinals.DataRows(rowIndex).Item(5) = lblTeam1Goals.Text.Replace("-1", "-") & " : " & lblTeam2Goals.Text.Replace("-1", "-")
         ladvFinals.Enabled = True
     End Sub
 
@@ -401,9 +401,9 @@ Partial Public Class frm_Tipp
     End Sub
 
     Private Sub LoadCaptions()
-        Me.cmdBack.Image = (frmMain.limg16.Images(1))
+        Me.cmdBack.Image = frmMain.limg16.Images(1)
         Me.cmdBack.ImageAlign = OpenNETCF.Drawing.ContentAlignment.MiddleLeft
-        Me.cmdMenu.Image = (frmMain.limg16.Images(2))
+        Me.cmdMenu.Image = frmMain.limg16.Images(2)
         Me.cmdMenu.ImageAlign = OpenNETCF.Drawing.ContentAlignment.MiddleLeft
 
         Me.cmdMenu.Text = clsLang.getMessage("cmd_Menu")
@@ -460,7 +460,7 @@ Partial Public Class frm_Tipp
         Dim id As String
         Dim wkGroup As String
 
-        Dim wkRowTemplate As New Resco.Controls.RowTemplate
+        Dim wkRowTemplate As Resco.Controls.RowTemplate
         wkRowTemplate = ladvFinals.Templates(0).Clone
         wkRowTemplate.BackColor = Color.Green
         wkRowTemplate.ForeColor = Color.Snow
