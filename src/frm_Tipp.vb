@@ -38,8 +38,8 @@ Partial Public Class frm_Tipp
             PtsDiff = 3
 
             With dtvTippSettings
-                .Items("txtPtsMatch").Value = 5
-                .Items("txtPtsDiff").Value = 3
+                .Items("txtPtsMatch").Value = PtsMatch
+                .Items("txtPtsDiff").Value = PtsDiff
             End With
 
             ' SaveSettings returns True unless it throws.
