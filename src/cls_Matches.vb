@@ -1290,8 +1290,6 @@ Public Class cls_Matches
 
     Dim dr1 As DataRow
     Dim tblDirRank As DataTable
-    Dim x As Integer
-    Dim q As Integer
     Dim c1 As DataColumn
     Dim c2 As DataColumn
     Dim c3 As DataColumn
@@ -1329,8 +1327,6 @@ Public Class cls_Matches
     dr.Dispose()
 
     'Spielen die Teams gegeneinander, zählen die Punkte und Tore
-    q = tblDirRank.Rows.Count - 1
-
     For Each dr1 In tblDirRank.Rows
       ' The overall figures come from the team's own tblGroups row, which is looked up by team and
       ' cup only. fldDiff is fldGoalsShot - fldGoalsGot; for example, 5 and 2 give 3.

@@ -39,7 +39,6 @@ Public Class frm_Main
 
         Dim RcfgReg As ArrayList = fileSearch("*.Rcfg")
         Dim cfidx As Integer
-        Dim wkRepair As Boolean = False
         Dim cmd As SqlCeCommand
         Dim rdr As SqlCeDataReader
         Dim sSQL As String
